@@ -2,7 +2,7 @@ Partial Class Form1
     Inherits DevExpress.XtraBars.Ribbon.RibbonForm
 
     Private WithEvents ribbonStatusBar As DevExpress.XtraBars.Ribbon.RibbonStatusBar
-    Private WithEvents ribbonImageCollection, ribbonImageCollectionLarge As DevExpress.Utils.ImageCollection
+    Private WithEvents ribbonImageCollection As DevExpress.Utils.ImageCollection
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents Timer2 As System.Windows.Forms.Timer
     Private WithEvents ribbonControl As DevExpress.XtraBars.Ribbon.RibbonControl

@@ -1,7 +1,6 @@
 Imports System.ComponentModel
 Imports System.IO
 Imports System.Data.SqlClient
-Imports System.Collections.IEnumerator
 Imports System.Text
 Imports System.Data.OleDb
 Imports System.Xml

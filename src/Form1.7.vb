@@ -265,9 +265,9 @@ Partial Public Class Form1
 
     Private Sub iHelp_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles iHelp.ItemClick
         If pLanguage = enuLanguage.English Then
-            Help.ShowHelp(Me, APlanPath & "A-Plan12.chm", HelpNavigator.TopicId, "???")
+            Help.ShowHelp(Me, APlanPath & "A-Plan12.chm", "???")
         Else
-            Help.ShowHelp(Me, APlanPath & "A-Plan12.chm", HelpNavigator.TopicId, "1667")
+            Help.ShowHelp(Me, APlanPath & "A-Plan12.chm", "1667")
         End If
     End Sub
 

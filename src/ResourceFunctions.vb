@@ -187,7 +187,7 @@ Module ResourceFunctions
                             ' Vor_ID 7 is stored under index 0, so the per-day start and end times
                             ' are indexed 0 to 6.
                             If Day_Number = 7 Then Day_Number = 0
-                            tCalendar(Day_Number) = SqlRead_DateTimes.Item("Beginn").ToShortTimeString
+                            If IsNothing(tCalendar(Day_Number)) Then tCalendar(Day_Number) = SqlRead_DateTimes.Item("Beginn").ToShortTimeString
                             tCalendar.LastHour(Day_Number) = SqlRead_DateTimes.Item("Fällig").ToShortTimeString
                         End If
                     End If

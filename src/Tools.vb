@@ -3,8 +3,14 @@ Imports System.Globalization
 Module Tools
 
     'APIs, um Unterteilungen von Sekunden zu messen ==>
-    Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
-    Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
+    Function QueryPerformanceCounter(ByRef X As Long) As Short
+        X = System.Diagnostics.Stopwatch.GetTimestamp()
+        Return 1
+    End Function
+    Function QueryPerformanceFrequency(ByRef X As Long) As Short
+        X = System.Diagnostics.Stopwatch.Frequency
+        Return 1
+    End Function
 
     Private lpFrequency As Long
     Public SessionStartTime As DateTime = Now
@@ -46,14 +52,14 @@ Module Tools
 
         Begin_of_next_Workday = Nothing
         ' MainCalendar is indexed by DayOfWeek (0 = Sunday). Each entry holds a start time as
-        ' "hh:mm" text, or Nothing for a day off. ParseExact with only a time gives that time
+        ' "HH:mm" text, or Nothing for a day off. ParseExact with only a time gives that time
         ' today, so the day offset is added afterwards.
         With Form1.Res.MainCalendar
-            Dim sTime As String = "hh:mm"
+            Dim sTime As String = "HH:mm"
             Dim x As CultureInfo = CultureInfo.InvariantCulture
             Dim d As Integer = Now.DayOfWeek
-            If Not IsNothing(.Item(d)) Then
-                Begin_of_next_Workday = DateTime.ParseExact(.Item(d), sTime, x)
+            If Not IsNothing(.FirstHour(d)) Then
+                Begin_of_next_Workday = DateTime.ParseExact(.FirstHour(d), sTime, x)
             Else
                 Dim cnt As Integer = 1
                 ' Checks the next seven days. k wraps past Saturday, and the last pass is the same
@@ -61,8 +67,8 @@ Module Tools
                 For i = d + 1 To d + 7
                     Dim k As Integer = i
                     If k >= 7 Then k -= 7
-                    If Not IsNothing(.Item(k)) Then
-                        Begin_of_next_Workday = DateTime.ParseExact(.Item(k), sTime, x)
+                    If Not IsNothing(.FirstHour(k)) Then
+                        Begin_of_next_Workday = DateTime.ParseExact(.FirstHour(k), sTime, x)
                         Begin_of_next_Workday = Begin_of_next_Workday.AddDays(cnt)
                         Exit Function
                     End If
