@@ -44,7 +44,7 @@ Partial Public Class Form1
 
             If IsDate(e.Node(ColIDs.tEnd_act)) And IsDate(e.Node(ColIDs.tBegin_act)) Then
 
-                ThisNode = treeList.FindNode(Function(n As TreeListNode) n(ColIDs.Name) = e.Node(ColIDs.Name))
+                ThisNode = treeList.FindNode(Function(n As TreeListNode) n IsNot e.Node AndAlso n(ColIDs.Level) = 99 AndAlso IsDate(n(ColIDs.tBegin_act)) AndAlso IsDate(n(ColIDs.tEnd_act)) AndAlso n(ColIDs.tBegin_act) < e.Node(ColIDs.tEnd_act) AndAlso n(ColIDs.tEnd_act) > e.Node(ColIDs.tBegin_act))
                 If Not IsNothing(ThisNode) Then
                     ' This runs on every repaint, so the overlap marker is appended only when it
                     ' is not already in the name.

@@ -186,18 +186,18 @@ Partial Public Class Form1
 								Dim s_row1 As String = """" & WorkNode.Id.ToString & """;""" & WorkNode(_ColIDs.Ord_ID).ToString & """;""" & WorkNode(_ColIDs.Pro_ID).ToString & """;""" & WorkNode(_ColIDs.Vor_ID).ToString & """;""" & WorkNode(_ColIDs.Dat_ID).ToString & """;""" _
 															& WorkNode(_ColIDs.Time_ID).ToString & """;""" & _Res.ID_No.ToString & """;""" & WorkNode(_ColIDs.tBegin_act).ToString & """;""" & WorkNode(_ColIDs.tEnd_act).ToString & """;""" & Capacity & """;""" & sDuration & """;""" & CompletedPercent & """;""" & Note & """;"""
 
-								' LastModification and the action come after s_row1, so the
-								' duplicate check below ignores them.
+								' LastModification comes after s_row1, so the duplicate check
+								' below ignores it; it compares s_row1 with the action.
 								Dim s As String = s_row1 & node(_ColIDs.LastModification).ToString & """;""" + p_action + """" + vbCrLf
 								' Skips a record identical to the previously written one.
 								' sRow1_last is shared, so this holds across calls, but only for
 								' consecutive duplicates.
-								If Form1.sRow1_last <> s_row1 Then
+								If Form1.sRow1_last <> s_row1 & p_action Then
 									' Opened in append mode, in UTF-8.
 									Dim sw As New System.IO.StreamWriter(_StoreFilename, True, System.Text.Encoding.UTF8)
 									sw.Write(s)
 									sw.Close()
-									Form1.sRow1_last = s_row1
+									Form1.sRow1_last = s_row1 & p_action
 								End If
 
 								' Set even when the duplicate check skipped the write.

@@ -132,6 +132,7 @@ Module ResourceFunctions
                 SqlCommand_DateTimes.CommandText = sSQL_DateTimes
                 SqlRead_DateTimes = SqlCommand_DateTimes.ExecuteReader
                 rWorkingDaysPerWeek = 0
+                Vor_ID_act = 0
                 tWorkTime = 0
                 While SqlRead_DateTimes.Read
                     If Not IsDBNull(SqlRead_DateTimes.Item("Vor_ID")) Then
@@ -622,7 +623,7 @@ L0:
     Private Sub Add_Special_Overtime_Calendar(ByVal Calendar As Calendar, ByVal pBeginRangeOfCal As Date, ByVal pEndRangeOfCal As Date, _
                                               ByRef WorkingMinutes As String, ByVal FirstDayOfWorkingMinutes As Date, ByVal LastDayOfWorkingMinutes As Date,
                                              ByVal Mode As Short)
-        Dim WorkMin_BeginRangeOfCal As Date = pBeginRangeOfCal
+        Dim WorkMin_BeginRangeOfCal As Date = pBeginRangeOfCal.AddMinutes(-1)
         Dim WorkMin_EndRangeOfCal As Date
         Dim FirstCalendarMinute As Integer
         Dim FirstWorkingMinute As Integer
@@ -630,7 +631,7 @@ L0:
         Dim CalendarLenght As Integer
         Dim OvertimeCalendarMinutes As String
 
-        '' Find the earliest Monday
+        '' Find the earliest Monday before the begin (a begin on Monday 00:00 is minute 10080 of the week before)
         Do Until WorkMin_BeginRangeOfCal.DayOfWeek = DayOfWeek.Monday
             WorkMin_BeginRangeOfCal = DateAdd(DateInterval.Day, -1, WorkMin_BeginRangeOfCal)
         Loop
@@ -687,11 +688,11 @@ L0:
                         FirstZeroMinuteofCalendar = w
                     End If
 
-                    ' The run ends before the next "0", or at the end of the string when none
+                    ' The run ends at the next "0" (exclusive), or at the end of the string when none
                     ' follows.
-                    LastZeroMinuteofCalendar = InStr(w, OvertimeCalendarMinutes, "0") - 1
+                    LastZeroMinuteofCalendar = InStr(w, OvertimeCalendarMinutes, "0")
                     If LastZeroMinuteofCalendar <= 0 Then
-                        LastZeroMinuteofCalendar = OvertimeCalendarMinutes.Length
+                        LastZeroMinuteofCalendar = OvertimeCalendarMinutes.Length + 1
                     End If
 
                     ' A run that would pass the period end is cut at LastCalendarMinute, and the

@@ -98,9 +98,9 @@ Module Tools
         'Ermittelt den Endzeitpunkt einer Arbeitszeit anhand der Kalenderangaben (Calendar)
 
         Dim BeginStunde As Long = DateDiff(DateInterval.Minute, Form1.Res.WorkingMinutes.tFirstDay, tBegin)
-        ' NthIndexOf is zero-based within the part of cn starting at the begin minute, so its
-        ' result adds directly to that offset.
-        Dim EndeMinute As Integer = NthIndexOf(Mid(Form1.Res.WorkingMinutes.cn, CInt(BeginStunde)), "1", tWorkMinutes)
+        ' NthIndexOf skips index 0, so the part of cn starts one minute before the begin; the
+        ' index of the n-th working minute then adds directly to the begin offset as its end.
+        Dim EndeMinute As Integer = NthIndexOf(Mid(Form1.Res.WorkingMinutes.cn, CInt(BeginStunde) - 1), "1", tWorkMinutes)
         Calc_Worktime_End = DateAdd(DateInterval.Minute, BeginStunde + EndeMinute, Form1.Res.WorkingMinutes.tFirstDay).AddSeconds(30)
 
     End Function

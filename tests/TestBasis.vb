@@ -70,4 +70,69 @@ Public Module TestBasis
     Public Function StoreLines(F As Form1) As String()
         Return File.ReadAllLines(F.StoreFilename)
     End Function
+
+    ''' <summary>
+    ''' Wie ein Benutzer: Maus über die Zelle (oder das Auswahlbild, Col = Nothing) des Knotens, dann Klick.
+    ''' </summary>
+    Public Sub Click(F As Form1, Node As TreeListNode, Col As Integer)
+        Dim Target = DevExpress.XtraTreeList.HitInfoType.SelectImage
+        If Col >= 0 Then Target = DevExpress.XtraTreeList.HitInfoType.Cell
+        Dim Tree = F.treeList
+        For Each P In Node_Parents(Node) : P.Expanded = True : Next
+        Tree.FocusedNode = Node
+        Application.DoEvents()
+        For y = 0 To Tree.Height - 1 Step 3
+            For x = 0 To Tree.Width - 1 Step 3
+                Dim Hit = Tree.CalcHitInfo(New Drawing.Point(x, y))
+                If Hit.HitInfoType = Target AndAlso Hit.Node Is Node AndAlso (Col < 0 OrElse Hit.Column.AbsoluteIndex = Col) Then
+                    Dim Args As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
+                    For Each Name In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+                        GetType(Control).GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Tree, {Args})
+                    Next
+                    Application.DoEvents()
+                    Exit Sub
+                End If
+            Next
+        Next
+        Assert.Fail("node not on screen")
+    End Sub
+
+    Private Function Node_Parents(Node As TreeListNode) As List(Of TreeListNode)
+        Dim All As New List(Of TreeListNode)
+        Dim P = Node.ParentNode
+        Do While P IsNot Nothing
+            All.Add(P) : P = P.ParentNode
+        Loop
+        Return All
+    End Function
+
+    ''' <summary>
+    ''' Trägt einen Wert ein wie der Zelleditor beim Schließen: Spalte im Fokus, dann SetValue.
+    ''' </summary>
+    Public Sub Edit(F As Form1, Node As TreeListNode, Col As Integer, Value As Object)
+        F.treeList.FocusedNode = Node
+        F.treeList.FocusedColumn = F.treeList.Columns(Col)
+        Node.SetValue(Col, Value)
+        Application.DoEvents()
+    End Sub
+
+    Public Function Named(F As Form1, Name As String) As TreeListNode
+        Return Nodes(F).First(Function(n) CStr(n(F.ColIDs.Name)) = Name)
+    End Function
+
+    ''' <summary>
+    ''' Die leere Zeitzeile unter dem (ersten) Balken des Vorgangs TaskName.
+    ''' </summary>
+    Public Function EmptyTime(F As Form1, TaskName As String) As TreeListNode
+        Dim Bar = Named(F, TaskName).Nodes(0)
+        Return Bar.Nodes.Cast(Of TreeListNode).First(Function(n) Not IsDate(n(F.ColIDs.tBegin_act)))
+    End Function
+
+    Public Function Registry(Name As String) As Object
+        Return Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\evvelin\A-Plan12\TimeTracking", Name, Nothing)
+    End Function
+
+    Public Function PrivateItem(F As Form1, Name As String) As DevExpress.XtraBars.BarButtonItem
+        Return GetType(Form1).GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F)
+    End Function
 End Module
