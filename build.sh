@@ -15,6 +15,7 @@ if [ -n "$need" ]; then
 fi
 
 bash stubs/host/prepare-db.sh mysql "$APLAN_RUN"
+bash stubs/host/prepare-db.sh access "$APLAN_RUN"
 dotnet build tests/APlanTimeTracking.Tests.vbproj -nologo -v q -clp:ErrorsOnly
 
 runner=$(ls ~/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe)
