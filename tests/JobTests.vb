@@ -152,7 +152,7 @@ Public Class JobTests
     End Sub
 
     ' Job 11: close without saving asks when there are entries (Cancel keeps the window, Yes discards the store
-    ' file); window, filters and level are saved and come back at the next start.
+    ' file); window, filters, level and column widths are saved and come back at the next start.
     <Test>
     Public Sub Close_AsksAndSavesSettings()
         F = StartForm()
@@ -161,6 +161,7 @@ Public Class JobTests
         Edit(F, Row, F.ColIDs.tEnd_act, #12/2/2026 10:00:00 AM#)
         F.iCompletedTasks.PerformClick()
         F.iLevel.EditValue = 4
+        F.treeList.Columns(F.ColIDs.Name).Width = 333
         Dim Seen = AnswerNextMessage(DialogResult.Cancel)
         F.iExit.PerformClick()
         Assert.That(Seen, Has.Member("Eingaben verwerfen?"))
@@ -173,6 +174,7 @@ Public Class JobTests
         F = StartForm(Fresh:=False)
         Assert.That(F.iCompletedTasks.Down, [Is].True)
         Assert.That(CInt(F.iLevel.EditValue), [Is].EqualTo(4))
+        Assert.That(F.treeList.Columns(F.ColIDs.Name).Width, [Is].EqualTo(333))
     End Sub
 
     ' Job 12: the about box opens.
