@@ -38,17 +38,23 @@ Public Class JobTests
         Assert.That(F.Tbx_Work_Act.Text, [Is].EqualTo(Bar(F.ColIDs.Work_act)))
     End Sub
 
-    ' Job 3: book a time by begin and end: duration and work follow, a new empty row appears, the store file gets the row.
+    ' Job 3: book a time by begin and end: duration and work follow, a new empty row appears, the store file gets
+    ' the row, and the time overlapping the one booked before on 01.12. is marked.
     <Test>
     Public Sub BookTime_StoresRowAndAddsEmptyRow()
         F = StartForm()
         Dim Row = EmptyTime(F, "Zeiterfassung einführen")
-        Edit(F, Row, F.ColIDs.tBegin_act, #12/2/2026 9:00:00 AM#)
-        Edit(F, Row, F.ColIDs.tEnd_act, #12/2/2026 10:30:00 AM#)
+        Edit(F, Row, F.ColIDs.tBegin_act, #12/1/2026 10:00:00 AM#)
+        Edit(F, Row, F.ColIDs.tEnd_act, #12/1/2026 11:30:00 AM#)
         Assert.That(Row(F.ColIDs.Duration_act), [Is].EqualTo("00 01:30"))
         Assert.That(Row(F.ColIDs.Work_act), [Is].EqualTo("01:30"))
         Assert.That(EmptyTime(F, "Zeiterfassung einführen"), [Is].Not.SameAs(Row))
-        Assert.That(StoreLines(F).Last, Does.Contain("""02.12.2026 09:00:00"";""02.12.2026 10:30:00"";""100"";""01:30""").And.EndWith("""keep"""))
+        Assert.That(StoreLines(F).Last, Does.Contain("""01.12.2026 10:00:00"";""01.12.2026 11:30:00"";""100"";""01:30""").And.EndWith("""keep"""))
+        F.Size = New Drawing.Size(1500, 950) ' so dass die Zeile zu sehen ist
+        PrivateItem(F, "iExpandAll").PerformClick()
+        F.treeList.Refresh()
+        Assert.That(Row(F.ColIDs.Name), [Is].EqualTo("Zeit 2 (Überlagerung!)"))
+        Assert.That(Nodes(F).First(Function(n) IsDate(n(F.ColIDs.tBegin_act)) AndAlso n(F.ColIDs.tBegin_act) = #11/3/2026 1:00:00 PM#)(F.ColIDs.Name), [Is].EqualTo("Zeit 2"))
         Assert.That(F.iSaveExit.Enabled, [Is].True)
     End Sub
 
