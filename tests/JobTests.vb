@@ -244,6 +244,20 @@ Public Class JobTests
         Assert.That(Ended AndAlso Program.ExitCode = 0, "ended " & Ended & If(Ended, " exit " & Program.ExitCode & " key " & Enter.ExitCode, ""))
     End Sub
 
+    ' Job 1 (refusal without tasks): the program says that the resource has no tasks and opens an empty tree.
+    <Test>
+    Public Sub Start_WithoutTasks_SaysSo()
+        Dim Dir = Directory.CreateDirectory(Path.Combine(RunDir, "ohneVorgaenge")).FullName
+        File.Copy(Path.Combine(RunDir, "Plan.apl"), Path.Combine(Dir, "Plan.apl"), True)
+        Process.Start("sqlite3", Dir & "/Plan.apl ""DELETE FROM Vorgaenge""").WaitForExit()
+        Host.WriteSettings("access", Dir, False, R1)
+        File.Copy(Path.Combine(RunDir, "holidays.apl"), Path.Combine(Dir, "holidays.apl"), True)
+        Dim Seen = AnswerNextMessage(DialogResult.OK)
+        F = APlanTimeTracking.My.MyProject.Forms.Form1
+        Assert.That(Seen, Has.Member("Keine Vorgänge"))
+        Assert.That(F.treeList.Nodes.Count, [Is].EqualTo(0))
+    End Sub
+
     ' Job 14: hints on the work-/real-time cells and on the timer icons.
     <Test>
     Public Sub Hints_OnCellsAndIcons()
