@@ -268,24 +268,12 @@ Public Class JobTests
     End Sub
 
     Private Function Hint(F As Form1, Node As DevExpress.XtraTreeList.Nodes.TreeListNode, Col As Integer) As String
-        Dim Tree = F.treeList
-        PrivateItem(F, "iExpandAll").PerformClick()
-        Tree.FocusedNode = Node
-        Application.DoEvents()
-        For y = 0 To Tree.Height - 1 Step 3
-            For x = 0 To Tree.Width - 1 Step 3
-                Dim Hit = Tree.CalcHitInfo(New Drawing.Point(x, y))
-                If Hit.Node Is Node AndAlso If(Col < 0, Hit.HitInfoType = DevExpress.XtraTreeList.HitInfoType.SelectImage, Hit.HitInfoType = DevExpress.XtraTreeList.HitInfoType.Cell AndAlso Hit.Column.AbsoluteIndex = Col) Then
-                    Dim P = Tree.PointToScreen(New Drawing.Point(x, y))
-                    Process.Start("xdotool", "mousemove " & P.X & " " & P.Y).WaitForExit()
-                    ' der angezeigte Hinweistext des ToolTipControllers
-                    Dim Shown = GetType(DevExpress.Utils.ToolTipController).GetField("lastText", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                    Dim Before = Shown.GetValue(F.ToolTipController1)
-                    Pump(Function() Shown.GetValue(F.ToolTipController1) IsNot Before, 5)
-                    Return Shown.GetValue(F.ToolTipController1)
-                End If
-            Next
-        Next
-        Return Nothing
+        Dim P = F.treeList.PointToScreen(OnScreen(F, Node, Col))
+        ' der angezeigte Hinweistext des ToolTipControllers
+        Dim Shown = GetType(DevExpress.Utils.ToolTipController).GetField("lastText", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Dim Before = Shown.GetValue(F.ToolTipController1)
+        Process.Start("xdotool", "mousemove " & P.X & " " & P.Y).WaitForExit()
+        Pump(Function() Shown.GetValue(F.ToolTipController1) IsNot Before, 5)
+        Return Shown.GetValue(F.ToolTipController1)
     End Function
 End Class

@@ -72,11 +72,22 @@ Public Module TestBasis
     End Function
 
     ''' <summary>
-    ''' Wie ein Benutzer: Maus über die Zelle (oder das Auswahlbild, Col = Nothing) des Knotens, dann Klick.
+    ''' Wie ein Benutzer: Maus über die Zelle (oder das Auswahlbild, Col < 0) des Knotens, dann Klick.
     ''' </summary>
     Public Sub Click(F As Form1, Node As TreeListNode, Col As Integer)
-        Dim Target = DevExpress.XtraTreeList.HitInfoType.SelectImage
-        If Col >= 0 Then Target = DevExpress.XtraTreeList.HitInfoType.Cell
+        Dim At = OnScreen(F, Node, Col)
+        Dim Args As New MouseEventArgs(MouseButtons.Left, 1, At.X, At.Y, 0)
+        For Each Name In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(F.treeList, {Args})
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Der Punkt im Baum über der Zelle (oder dem Auswahlbild, Col &lt; 0) des Knotens; die Eltern werden geöffnet.
+    ''' </summary>
+    Public Function OnScreen(F As Form1, Node As TreeListNode, Col As Integer) As Drawing.Point
+        Dim Target = If(Col < 0, DevExpress.XtraTreeList.HitInfoType.SelectImage, DevExpress.XtraTreeList.HitInfoType.Cell)
         Dim Tree = F.treeList
         For Each P In Node_Parents(Node) : P.Expanded = True : Next
         Tree.FocusedNode = Node
@@ -84,18 +95,11 @@ Public Module TestBasis
         For y = 0 To Tree.Height - 1 Step 3
             For x = 0 To Tree.Width - 1 Step 3
                 Dim Hit = Tree.CalcHitInfo(New Drawing.Point(x, y))
-                If Hit.HitInfoType = Target AndAlso Hit.Node Is Node AndAlso (Col < 0 OrElse Hit.Column.AbsoluteIndex = Col) Then
-                    Dim Args As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
-                    For Each Name In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
-                        GetType(Control).GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Tree, {Args})
-                    Next
-                    Application.DoEvents()
-                    Exit Sub
-                End If
+                If Hit.HitInfoType = Target AndAlso Hit.Node Is Node AndAlso (Col < 0 OrElse Hit.Column.AbsoluteIndex = Col) Then Return New Drawing.Point(x, y)
             Next
         Next
         Assert.Fail("node not on screen")
-    End Sub
+    End Function
 
     Private Function Node_Parents(Node As TreeListNode) As List(Of TreeListNode)
         Dim All As New List(Of TreeListNode)
