@@ -72,7 +72,7 @@ Public Module TestBasis
     End Function
 
     ''' <summary>
-    ''' Wie ein Benutzer: Maus über die Zelle (oder das Auswahlbild, Col < 0) des Knotens, dann Klick.
+    ''' Wie ein Benutzer: Maus über die Zelle (oder das Auswahlbild, Col &lt; 0) des Knotens, dann Klick.
     ''' </summary>
     Public Sub Click(F As Form1, Node As TreeListNode, Col As Integer)
         Dim At = OnScreen(F, Node, Col)
