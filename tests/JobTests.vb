@@ -86,18 +86,26 @@ Public Class JobTests
         Assert.That(StoreLines(F).Last, Does.Contain("""00:30"""))
     End Sub
 
-    ' Job 6: deleting a selected time stores it as "delete" and takes it out of the totals.
+    ' Job 6: deleting a selected time stores it as "delete" and takes it out of the totals of its bar, the tasks
+    ' above it and the per-day list.
     <Test>
     Public Sub DeleteTime_StoredAsDeleteAndTotalsDrop()
         F = StartForm()
-        Dim Bar = Named(F, "Zeiterfassung einführen").Nodes(0)
+        Dim Task = Named(F, "Anmeldeseite gestalten")
+        Dim Bar = Task.Nodes(0), Entwurf = Task.ParentNode
         Dim Time = Bar.Nodes(0)
         F.treeList.FocusedNode = Time
         F.treeList.Selection.Set(Time)
         F.iDelete.PerformClick()
         Assert.That(Time(F.ColIDs.Level), [Is].EqualTo(100))
-        Assert.That(StoreLines(F).Last, Does.EndWith("""delete"""))
-        Assert.That(Bar(F.ColIDs.Work_act), [Is].EqualTo("").Or.EqualTo("00:00"))
+        Assert.That(StoreLines(F).Last, Does.Contain(";""02.11.2026 08:00:00"";").And.EndWith(";""delete"""))
+        Dim V = Function(x As DevExpress.XtraTreeList.Nodes.TreeListNode) New Object() {x(F.ColIDs.tBegin_act), x(F.ColIDs.tEnd_act), x(F.ColIDs.Work_act), x(F.ColIDs.Work_act_div_pld)}
+        Assert.That(V(Bar), [Is].EqualTo(New Object() {#11/3/2026 1:00:00 PM#, #11/3/2026 4:30:00 PM#, "03:30", 17.5}))
+        Assert.That(Bar(F.ColIDs.Times), [Is].EqualTo(1))
+        Assert.That(V(Task), [Is].EqualTo(New Object() {#11/3/2026 1:00:00 PM#, #11/3/2026 4:30:00 PM#, "03:30", CSng(9.7)}))
+        Assert.That(V(Entwurf), [Is].EqualTo(New Object() {#11/3/2026 1:00:00 PM#, #11/11/2026 1:30:00 AM#, "07:00", 13.5}))
+        Assert.That(V(Entwurf.ParentNode)(2), [Is].EqualTo("07:00"))
+        Assert.That(F.Lst_DurationPerDay.Rows.Count, [Is].EqualTo(4))
     End Sub
 
     ' Job 7: the "completed tasks" filter shows the completed task's bar, which is hidden without it.

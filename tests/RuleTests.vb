@@ -282,25 +282,6 @@ sqlite3 ""$R/en/english.res"" ""INSERT INTO Strings VALUES ('Leer', '*'), ('Summ
     End Sub
 
     <Test>
-    Public Sub Delete_StoredAsDeleteAndTotalsRecomputed()
-        Start()
-        Dim T1 = N(99, 10, 3, 1, 1)
-        F.treeList.Selection.Set(T1)
-        F.iDelete.PerformClick()
-        Dim Last = StoreLines(F).Last
-        Assert.That(Last, Does.Contain(";""02.11.2026 08:00:00"";").And.EndWith(";""delete"""))
-        Assert.That(T1(F.ColIDs.Level), [Is].EqualTo(100))
-        Dim Bar = N(98, 10, 3, 1, 1), Task = N(5, 10, 3, 0, 3), Entwurf = N(4, 10, 2, 0, 2), Top = N(3, 10, 1, 0, 1)
-        Dim V = Function(x As TreeListNode) New Object() {x(F.ColIDs.tBegin_act), x(F.ColIDs.tEnd_act), x(F.ColIDs.Work_act), x(F.ColIDs.Work_act_div_pld)}
-        Assert.That(V(Bar), [Is].EqualTo(New Object() {#11/3/2026 1:00:00 PM#, #11/3/2026 4:30:00 PM#, "03:30", 17.5}))
-        Assert.That(Bar(F.ColIDs.Times), [Is].EqualTo(1))
-        Assert.That(V(Task), [Is].EqualTo(New Object() {#11/3/2026 1:00:00 PM#, #11/3/2026 4:30:00 PM#, "03:30", CSng(9.7)}))
-        Assert.That(V(Entwurf), [Is].EqualTo(New Object() {#11/3/2026 1:00:00 PM#, #11/11/2026 1:30:00 AM#, "07:00", 13.5}))
-        Assert.That(V(Top)(2), [Is].EqualTo("07:00"))
-        Assert.That(F.Lst_DurationPerDay.Rows.Count, [Is].EqualTo(4))
-    End Sub
-
-    <Test>
     Public Sub TypedDuration_SetsEndInRealAndWorkingTime()
         Start()
         Dim Ids = F.ColIDs

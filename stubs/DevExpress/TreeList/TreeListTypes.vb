@@ -94,23 +94,12 @@ Namespace DevExpress.XtraTreeList.Columns
     End Class
 
     Public Class TreeListColumnCollection
-        Implements IEnumerable(Of TreeListColumn)
-        Private ReadOnly list As New List(Of TreeListColumn)
+        Inherits TreeListItems(Of TreeListColumn)
         Friend ReadOnly TreeList As TreeList
         Friend Sub New(owner As TreeList)
             TreeList = owner
         End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return list.Count
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(index As Integer) As TreeListColumn
-            Get
-                Return If(index >= 0 AndAlso index < list.Count, list(index), Nothing)
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(fieldName As String) As TreeListColumn
+        Default Public Overloads ReadOnly Property Item(fieldName As String) As TreeListColumn
             Get
                 Return list.FirstOrDefault(Function(c) String.Equals(c.FieldName, fieldName, StringComparison.OrdinalIgnoreCase))
             End Get
@@ -128,36 +117,13 @@ Namespace DevExpress.XtraTreeList.Columns
         Friend Function VisibleColumns() As List(Of TreeListColumn)
             Return list.Where(Function(c) c.VisibleIndex >= 0).OrderBy(Function(c) c.VisibleIndex).ToList()
         End Function
-        Public Function GetEnumerator() As IEnumerator(Of TreeListColumn) Implements IEnumerable(Of TreeListColumn).GetEnumerator
-            Return list.ToList().GetEnumerator()
-        End Function
-        Private Function GetEnumerator1() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return GetEnumerator()
-        End Function
     End Class
 End Namespace
 
 Namespace DevExpress.XtraTreeList.Nodes
 
     Public Class TreeListNodes
-        Implements IEnumerable(Of TreeListNode)
-        Friend ReadOnly List As New List(Of TreeListNode)
-        Public ReadOnly Property Count As Integer
-            Get
-                Return List.Count
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(index As Integer) As TreeListNode
-            Get
-                Return List(index)
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator(Of TreeListNode) Implements IEnumerable(Of TreeListNode).GetEnumerator
-            Return List.ToList().GetEnumerator()
-        End Function
-        Private Function GetEnumerator1() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return GetEnumerator()
-        End Function
+        Inherits TreeListItems(Of TreeListNode)
     End Class
 
     Public Class TreeListNode
@@ -282,6 +248,29 @@ Namespace DevExpress.XtraTreeList.ViewInfo
 End Namespace
 
 Namespace DevExpress.XtraTreeList
+
+    ' The tree's read-only lists (columns, nodes, selection): Count, (i) - Nothing past the end - and For Each
+    ' over a copy, so a handler may change the list while it is walked.
+    Public MustInherit Class TreeListItems(Of T As Class)
+        Implements IEnumerable(Of T)
+        Friend ReadOnly List As New List(Of T)
+        Public ReadOnly Property Count As Integer
+            Get
+                Return List.Count
+            End Get
+        End Property
+        Default Public ReadOnly Property Item(index As Integer) As T
+            Get
+                Return If(index >= 0 AndAlso index < List.Count, List(index), Nothing)
+            End Get
+        End Property
+        Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
+            Return List.ToList().GetEnumerator()
+        End Function
+        Private Function GetEnumerator1() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return GetEnumerator()
+        End Function
+    End Class
     Public Enum ShowButtonModeEnum
         [Default]
         ShowOnlyInEditor
@@ -354,22 +343,11 @@ Namespace DevExpress.XtraTreeList
 
     ' The selected nodes; (i) past the end gives Nothing.
     Public Class TreeListMultiSelection
-        Implements IEnumerable(Of TreeListNode)
-        Private ReadOnly list As New List(Of TreeListNode)
+        Inherits TreeListItems(Of TreeListNode)
         Private ReadOnly tree As TreeList
         Friend Sub New(t As TreeList)
             tree = t
         End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return list.Count
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(index As Integer) As TreeListNode
-            Get
-                Return If(index >= 0 AndAlso index < list.Count, list(index), Nothing)
-            End Get
-        End Property
         ' Clears the selection and selects node (Nothing: clears only).
         Public Sub [Set](node As TreeListNode)
             If list.Count = If(node Is Nothing, 0, 1) AndAlso (node Is Nothing OrElse list(0) Is node) Then Return
@@ -385,12 +363,6 @@ Namespace DevExpress.XtraTreeList
             If selected Then list.Add(node) Else list.Remove(node)
             tree.SelectionChangedCore()
         End Sub
-        Public Function GetEnumerator() As IEnumerator(Of TreeListNode) Implements IEnumerable(Of TreeListNode).GetEnumerator
-            Return list.ToList().GetEnumerator()
-        End Function
-        Private Function GetEnumerator1() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-            Return GetEnumerator()
-        End Function
     End Class
 
     ' Visits every node, a parent before its children.
