@@ -5,15 +5,6 @@ set -e
 cd "$(dirname "$0")"
 . ./env.sh
 
-need=""
-for p in mono-devel xvfb xauth mariadb-server unixodbc odbc-mariadb libsqliteodbc sqlite3 xdotool; do
-    dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
-done
-if [ -n "$need" ]; then
-    apt-get update -qq
-    DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
-fi
-
 bash stubs/host/prepare-db.sh mysql "$APLAN_RUN"
 bash stubs/host/prepare-db.sh access "$APLAN_RUN"
 dotnet build tests/APlanTimeTracking.Tests.vbproj -nologo -v q -clp:ErrorsOnly

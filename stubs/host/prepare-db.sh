@@ -6,9 +6,6 @@ set -e
 KIND=${1:-mysql}; DATADIR=${2:?DATADIR missing}; HERE=$(cd "$(dirname "$0")" && pwd); SCHEMA=$HERE/../../db/schema.sql
 mkdir -p "$DATADIR"
 
-PKGS="mariadb-server unixodbc odbc-mariadb libsqliteodbc sqlite3"
-dpkg -s $PKGS >/dev/null 2>&1 || { apt-get update >/dev/null && apt-get install -y $PKGS >/dev/null; }
-
 # ODBC-Treibernamen: der Name, den das Programm nennt, fuer MariaDB Connector/ODBC; SQLite3 fuer die Dateien
 reg_driver() { # NAME SO-DATEI
   odbcinst -q -d -n "$1" >/dev/null 2>&1 && return 0
