@@ -620,7 +620,7 @@ Namespace DevExpress.XtraTreeList
                 k.Handled = True : k.SuppressKeyPress = True
             End Sub
             AddHandler s.Host.Leave, Sub() BeginInvoke(New Action(Sub() If edit Is s AndAlso Not s.Host.ContainsFocus Then CommitEditor()))
-            s.Host.Controls.Add(ctl)
+            If ctl.Parent Is Nothing Then s.Host.Controls.Add(ctl)
             edit = s
             Controls.Add(s.Host)
             s.Host.BringToFront()
