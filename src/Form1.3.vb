@@ -165,8 +165,10 @@ Partial Public Class Form1
                 End If
                 If Len(server_str) Then Connection.ConnectionString += ";database=" & server_str
                 Connection.ConnectionString += ";UID=" & serveruid & ";PWD=" & serverpw & ";Option=16387"
-                Reg.DeleteValue("PW")
+                ' A missing value (already removed by an earlier start) is ignored.
+                Reg.DeleteValue("PW", False)
         End Select
+        If Not IsNothing(Reg) Then Reg.Close()
 
         'Read Resource values from Registry
         Res.ID_No = My.Computer.Registry.GetValue(RegRoot & "TimeTracking", "Res_ID_No", 0)

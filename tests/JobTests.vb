@@ -226,16 +226,18 @@ Public Class JobTests
         CloseForm()
         Assert.That(Registry("Worktime"), [Is].EqualTo("False"))
     End Sub
-    ' Job 1 (refusals): not started by the host, a database that cannot be opened, an unknown resource, no
-    ' calendar: the program says why and ends (run as its own process; the message is answered with Enter).
-    <TestCase("Open", "Fehler beim"), TestCase("Data_Path", "Fehler beim"), TestCase("Res_ID_No", "Ressource nicht gefunden"), TestCase("Calendar", "Fehler!")>
+    ' Job 1 (refusals): not started by the host, a database that cannot be opened (also a MySQL start whose password
+    ' an earlier start has already removed), an unknown resource, no calendar: the program says why and ends (run as
+    ' its own process; the message is answered with Enter).
+    <TestCase("Open", "Fehler beim"), TestCase("Data_Path", "Fehler beim"), TestCase("PW", "Fehler beim"), TestCase("Res_ID_No", "Ressource nicht gefunden"), TestCase("Calendar", "Fehler!")>
     Public Sub Start_Refused(Broken As String, Title As String)
-        Host.WriteSettings("access", RunDir, False, R1)
+        Host.WriteSettings(If(Broken = "PW", "mysql", "access"), RunDir, False, R1)
         Host.WritePassword()
         Dim Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\evvelin\A-Plan12\" & If(Broken = "Open" Or Broken = "Res_ID_No", "TimeTracking", "Files"))
         Select Case Broken
             Case "Open" : Key.SetValue("Open", 0)
             Case "Data_Path" : Key.SetValue("Data_Path", RunDir & "/fehlt")
+            Case "PW" : Key.DeleteValue("PW")
             Case "Res_ID_No" : Key.SetValue("Res_ID_No", "R9")
             Case "Calendar"
                 Dim Dir = Directory.CreateDirectory(Path.Combine(RunDir, "ohneKalender")).FullName
