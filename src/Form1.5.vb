@@ -36,6 +36,7 @@ Partial Public Class Form1
                 End If
             End If
         End While
+        DBReader.Close()
         DBCmd.Dispose()
 
         ComboBox_Resources.Items.Clear()
@@ -59,6 +60,7 @@ Partial Public Class Form1
                 Resources.Add(Resource)
             End If
         End While
+        DBReader2.Close()
         DBCmd2.Dispose()
 
 

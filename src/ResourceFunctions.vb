@@ -33,6 +33,7 @@ Module ResourceFunctions
             End If
         Loop
 
+        SqlRead_CheckInputID.Close()
         SqlCommand_CheckInputID.Dispose()
         Return bMatch
     End Function
@@ -349,6 +350,8 @@ Module ResourceFunctions
             End If
 
         Catch ex As Exception
+        Finally
+            AP_Connection.Close()
         End Try
 
         Return Absences
@@ -374,6 +377,7 @@ Module ResourceFunctions
                 Absences.Add(tAbsence)
             End If
         Loop
+        SqlRead_Absences.Close()
         SqlCommand_Absences.Dispose()
 
         Return Absences
