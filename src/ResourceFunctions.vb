@@ -667,6 +667,12 @@ L0:
             ' into the resource string.
             FirstWorkingMinute = DateDiff(DateInterval.Minute, FirstDayOfWorkingMinutes, pBeginRangeOfCal)
             LastCalendarMinute = DateDiff(DateInterval.Minute, FirstDayOfWorkingMinutes, pEndRangeOfCal)
+            ' A period that begins before the range, or at its first minute (which has no position in
+            ' the string), is laid over it from position 1 on.
+            If FirstWorkingMinute < 1 Then
+                FirstCalendarMinute = FirstCalendarMinute + 1 - FirstWorkingMinute
+                FirstWorkingMinute = 1
+            End If
 
             If Mode = 1 Then
                 ' Mid with length Int32.MaxValue replaces as many characters as the source
@@ -759,8 +765,10 @@ L0:
                     PosBegin = DateDiff(DateInterval.Minute, FirstDayOfWorkingMinutes, tAbsence.tBegin_act)
                     PosEnd = DateDiff(DateInterval.Minute, FirstDayOfWorkingMinutes, tAbsence.tEnd_act)
                     ' An absence needs a begin inside the range and an end after the begin. One
-                    ' extra minute is cleared so the end minute is included.
+                    ' extra minute is cleared so the end minute is included. The range's first
+                    ' minute has no position in the string, so a begin there is cleared from 1.
                     If PosBegin >= 0 And PosEnd > PosBegin Then
+                        If PosBegin = 0 Then PosBegin = 1
                         Length = PosEnd - PosBegin + 1
                         Mid(WorkingMinutes, PosBegin, Length) = StrDup(Length, "0")
                     End If

@@ -84,6 +84,8 @@ Module Tools
 
         Dim tFirstDay As DateTime = Form1.Res.WorkingMinutes.tFirstDay
         Dim St_1 As Integer = DateDiff(DateInterval.Minute, tFirstDay, tBegin)
+        ' The first minute of tFirstDay has no position in cn; counting starts with the next one.
+        If St_1 = 0 Then St_1 = 1
         Dim St_2 As Integer = DateDiff(DateInterval.Minute, tFirstDay, tEnd)
         Dim Minuten As Integer = St_2 - St_1
         ' An end before the begin yields 0 rather than a negative span.
@@ -100,7 +102,9 @@ Module Tools
         Dim BeginStunde As Long = DateDiff(DateInterval.Minute, Form1.Res.WorkingMinutes.tFirstDay, tBegin)
         ' NthIndexOf skips index 0, so the part of cn starts one minute before the begin; the
         ' index of the n-th working minute then adds directly to the begin offset as its end.
-        Dim EndeMinute As Integer = NthIndexOf(Mid(Form1.Res.WorkingMinutes.cn, CInt(BeginStunde) - 1), "1", tWorkMinutes)
+        ' "00" stands for the two minutes before the first position of cn (the minute before
+        ' tFirstDay and its first minute), so a begin at tFirstDay counts from there as well.
+        Dim EndeMinute As Integer = NthIndexOf(Mid("00" & Form1.Res.WorkingMinutes.cn, CInt(BeginStunde) + 1), "1", tWorkMinutes)
         Calc_Worktime_End = DateAdd(DateInterval.Minute, BeginStunde + EndeMinute, Form1.Res.WorkingMinutes.tFirstDay).AddSeconds(30)
 
     End Function

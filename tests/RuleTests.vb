@@ -9,14 +9,17 @@ Public Class RuleTests
     Private C As New System.Data.OleDb.OleDbConnection
 
     ' Zum Beispielplan: 220 'Samstag' am Sa 09.01. und Di 12.01.2027, 210 'Samstag' am Di 19.01.2027, Kalender 'Leer'
-    ' ohne Zeilen (ohne Feiertage) und 'Samstag2' (Sa 10-12); Monday.apl dazu 210 ab Mo 25.01.2027 00:00; englische Texte.
+    ' ohne Zeilen (ohne Feiertage) und 'Samstag2' (Sa 10-12); Monday.apl dazu 210 ab Mo 25.01.2027
+    ' 00:00, 220 ab Mo 01.02.2027 00:00 für eine Woche und 210 von 2000 bis zwei Tage nach dem Beginn des eingelesenen
+    ' Zeitraums (heute vor zwei Jahren); englische Texte.
     Const Setup As String = "set -e; bash stubs/host/prepare-db.sh access ""$R/en"" english; bash stubs/host/prepare-db.sh access ""$R""
 sqlite3 ""$R/Plan.apl"" ""INSERT INTO Datum (Ord_ID, Pro_ID, Vor_ID, Dat_ID, Kennung, Bezeichn, Beginn, Fällig, Dauer) VALUES
  (900,1,0,3,220,'Samstag','2027-01-09 00:00:00','2027-01-10 00:00:00',NULL), (900,1,0,4,220,'Samstag','2027-01-12 00:00:00','2027-01-13 00:00:00',NULL),
  (900,1,0,5,210,'Samstag','2027-01-19 00:00:00','2027-01-20 00:00:00',NULL), (800,4,6,1,100,NULL,'1900-01-01 10:00:00','1900-01-01 12:00:00',2);
  INSERT INTO Projekte (Ord_ID, Pro_ID, Kennung, Bezeich, Ressourcen) VALUES (800,3,100,'Leer','0'), (800,4,100,'Samstag2','1');""
 cp ""$R/Plan.apl"" ""$R/Monday.apl""
-sqlite3 ""$R/Monday.apl"" ""INSERT INTO Datum (Ord_ID, Pro_ID, Vor_ID, Dat_ID, Kennung, Bezeichn, Beginn, Fällig) VALUES (900,1,0,6,210,'Samstag','2027-01-25 00:00:00','2027-01-26 00:00:00')""
+sqlite3 ""$R/Monday.apl"" ""INSERT INTO Datum (Ord_ID, Pro_ID, Vor_ID, Dat_ID, Kennung, Bezeichn, Beginn, Fällig) VALUES (900,1,0,6,210,'Samstag','2027-01-25 00:00:00','2027-01-26 00:00:00'),
+ (900,1,0,7,220,'Samstag','2027-02-01 00:00:00','2027-02-08 00:00:00'), (900,1,0,8,210,'Samstag','2000-01-03 00:00:00',datetime('now','localtime','start of day','-2 years','+2 days'))""
 sqlite3 ""$R/en/english.res"" ""INSERT INTO Strings VALUES ('Leer', '*'), ('Summe  ', 'Total')"""
 
     <OneTimeSetUp>
@@ -133,6 +136,12 @@ sqlite3 ""$R/en/english.res"" ""INSERT INTO Strings VALUES ('Leer', '*'), ('Summ
         Assert.That(M(#11/19/2026 4:00:00 PM#, #11/23/2026 9:00:00 AM#), [Is].EqualTo(120))  ' Urlaub Fr 20.11.
         Assert.That(M(#12/23/2026 4:00:00 PM#, #12/28/2026 9:00:00 AM#), [Is].EqualTo(120))  ' 24.12.2026 fest, 25.12. jährlich
         Assert.That(M(#12/24/2025#, #12/27/2025#), [Is].EqualTo(960))                         ' 2025 nur der 25.12.
+        ' Urlaub ab der ersten Minute des eingelesenen Zeitraums (ein Montag); gezählt wird von dort an
+        Dim First = F.Res.WorkingMinutes.tFirstDay
+        ResourceFunctions.Add_WorkingTimes_to_Res(F.Res, ResourceFunctions.Read_Calendars_from_DB(C), New List(Of Absence),
+                                                  New List(Of Absence) From {New Absence("Urlaub", First, First.AddDays(1))}, C)
+        Assert.That(M(First, First.AddDays(2)), [Is].EqualTo(480))   ' Mo frei, Di 8 h
+        Assert.That(Tools.Calc_Worktime_End(First, 60), [Is].EqualTo(First.AddDays(1).AddHours(9).AddSeconds(30)))
     End Sub
 
     <Test>
@@ -146,7 +155,7 @@ sqlite3 ""$R/en/english.res"" ""INSERT INTO Strings VALUES ('Leer', '*'), ('Summ
     End Sub
 
     <Test>
-    Public Sub SpecialCalendarPeriod_StartingMondayMidnight()
+    Public Sub SpecialCalendarPeriods_StartingMondayMidnightOrBeforeTheRange()
         Dim C2 As New System.Data.OleDb.OleDbConnection With {.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & RunDir & "/Monday.apl"}
         C2.Open()
         Dim R As New Resource("R1", 900, 1)
@@ -157,6 +166,9 @@ sqlite3 ""$R/en/english.res"" ""INSERT INTO Strings VALUES ('Leer', '*'), ('Summ
         End Try
         Dim Mon As Integer = DateDiff(DateInterval.Minute, R.WorkingMinutes.tFirstDay, #1/25/2027#)
         Assert.That(Mid(R.WorkingMinutes.cn, Mon, 2880).Count(Function(ch) ch = "1"c), [Is].EqualTo(480))   ' Mo frei, Di 8 h
+        Dim Sat As Integer = DateDiff(DateInterval.Minute, R.WorkingMinutes.tFirstDay, #2/6/2027#)
+        Assert.That(Mid(R.WorkingMinutes.cn, Sat, 1440).Count(Function(ch) ch = "1"c), [Is].EqualTo(240))   ' 220 ab Mo 00:00: Sa 09-13
+        Assert.That(Mid(R.WorkingMinutes.cn, 1440, 1440).Count(Function(ch) ch = "1"c), [Is].EqualTo(0))   ' 210 seit 2000: erster Di frei
     End Sub
 
     <Test>
