@@ -117,7 +117,7 @@ Module ResourceFunctions
                 tCalendar.IsDefault = If(SqlRead.Item("Kennung") = 101, True, False)
                 ' Holidays apply when Ressourcen is empty or "1". Any other value switches them
                 ' off for resources on this calendar.
-                If IsDBNull(SqlRead.Item("Ressourcen")) Or SqlRead.Item("Ressourcen") = "1" Then
+                If IsDBNull(SqlRead.Item("Ressourcen")) OrElse SqlRead.Item("Ressourcen") = "1" Then
                     tCalendar.HolidaysEnabled = True
                 Else
                     tCalendar.HolidaysEnabled = False

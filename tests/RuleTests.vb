@@ -9,14 +9,14 @@ Public Class RuleTests
     Private C As New System.Data.OleDb.OleDbConnection
 
     ' Zum Beispielplan: 220 'Samstag' am Sa 09.01. und Di 12.01.2027, 210 'Samstag' am Di 19.01.2027, Kalender 'Leer'
-    ' ohne Zeilen (ohne Feiertage) und 'Samstag2' (Sa 10-12); Monday.apl dazu 210 ab Mo 25.01.2027
+    ' ohne Zeilen (ohne Feiertage), 'Samstag2' (Sa 10-12) und 'Ohne' (Ressourcen NULL); Monday.apl dazu 210 ab Mo 25.01.2027
     ' 00:00, 220 ab Mo 01.02.2027 00:00 für eine Woche und 210 von 2000 bis zwei Tage nach dem Beginn des eingelesenen
     ' Zeitraums (heute vor zwei Jahren); englische Texte.
     Const Setup As String = "set -e; bash stubs/host/prepare-db.sh access ""$R/en"" english; bash stubs/host/prepare-db.sh access ""$R""
 sqlite3 ""$R/Plan.apl"" ""INSERT INTO Datum (Ord_ID, Pro_ID, Vor_ID, Dat_ID, Kennung, Bezeichn, Beginn, Fällig, Dauer) VALUES
  (900,1,0,3,220,'Samstag','2027-01-09 00:00:00','2027-01-10 00:00:00',NULL), (900,1,0,4,220,'Samstag','2027-01-12 00:00:00','2027-01-13 00:00:00',NULL),
  (900,1,0,5,210,'Samstag','2027-01-19 00:00:00','2027-01-20 00:00:00',NULL), (800,4,6,1,100,NULL,'1900-01-01 10:00:00','1900-01-01 12:00:00',2);
- INSERT INTO Projekte (Ord_ID, Pro_ID, Kennung, Bezeich, Ressourcen) VALUES (800,3,100,'Leer','0'), (800,4,100,'Samstag2','1');""
+ INSERT INTO Projekte (Ord_ID, Pro_ID, Kennung, Bezeich, Ressourcen) VALUES (800,3,100,'Leer','0'), (800,4,100,'Samstag2','1'), (800,5,100,'Ohne',NULL);""
 cp ""$R/Plan.apl"" ""$R/Monday.apl""
 sqlite3 ""$R/Monday.apl"" ""INSERT INTO Datum (Ord_ID, Pro_ID, Vor_ID, Dat_ID, Kennung, Bezeichn, Beginn, Fällig) VALUES (900,1,0,6,210,'Samstag','2027-01-25 00:00:00','2027-01-26 00:00:00'),
  (900,1,0,7,220,'Samstag','2027-02-01 00:00:00','2027-02-08 00:00:00'), (900,1,0,8,210,'Samstag','2000-01-03 00:00:00',datetime('now','localtime','start of day','-2 years','+2 days'))""
@@ -122,6 +122,7 @@ sqlite3 ""$R/en/english.res"" ""INSERT INTO Strings VALUES ('Leer', '*'), ('Summ
         Dim Empty = Cals.Single(Function(x) x.Name = "Leer")
         Assert.That({Empty.HoursPerWeek, Empty.HoursPerDay, Ones(Empty.WorkingMinutes)}, [Is].EqualTo({40, 8, 0}))
         Assert.That(Empty.HolidaysEnabled, [Is].False)
+        Assert.That(Cals.Single(Function(x) x.Name = "Ohne").HolidaysEnabled, [Is].True)   ' Ressourcen NULL: Feiertage gelten
         ' ein Samstag-Kalender nach einem, dessen letzter Tag auch Samstag war: 1 Tag zu 2 Stunden
         Dim Sat2 = Cals.Single(Function(x) x.Name = "Samstag2")
         Assert.That({Sat2.HoursPerWeek, Sat2.HoursPerDay}, [Is].EqualTo({2, 2}))
