@@ -374,8 +374,7 @@ Fehler:
             If p > 1 Then
                 s = Left(s, p - 1)
                 c = Val(s)
-                Conv_String_to_Hours = Summe + c * pFahrTagStunden
-                Exit Function
+                Summe += c * pFahrTagStunden
             End If
         Else
             '=======================================================
@@ -445,11 +444,11 @@ Fehler:
                     s = Mid(s, I, 99)
                 End If
             Next x
-            If Negativ Then
-                Summe = -Summe
-            End If
 
             '=======================================================
+        End If
+        If Negativ Then
+            Summe = -Summe
         End If
 Ende:
         Conv_String_to_Hours = Summe

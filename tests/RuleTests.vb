@@ -85,6 +85,7 @@ sqlite3 ""$R/en/english.res"" ""INSERT INTO Strings VALUES ('Leer', '*'), ('Summ
         Assert.That(H("1W"), [Is].EqualTo(40))
         Assert.That(H("1J"), [Is].EqualTo(2087.1428).Within(0.001))
         Assert.That(H("-2h"), [Is].EqualTo(-2))
+        Assert.That({H("-1:30"), H("-2 5:30")}, [Is].EqualTo({-1.5, -21.5}))  ' Vorzeichen auch mit Doppelpunkt
         Assert.That(H("+2h"), [Is].EqualTo(2))
         Assert.That(Tools.Conv_String_to_Hours(True, False, 8, 40, "2ASTD"), [Is].EqualTo(2))   ' Arbeits-Präfix A fällt weg
         Assert.That(H("2ASTD"), [Is].EqualTo(0))
