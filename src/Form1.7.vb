@@ -128,9 +128,6 @@ Partial Public Class Form1
 			Dim WorkNode As TreeListNode
 			Dim isDummy As Boolean = False
 
-			' A failing statement is skipped and execution goes on with the next one, so one bad
-			' node does not stop the whole iteration.
-			On Error Resume Next
 			' Only levels 98 to 100 with a date in LastModification, changed after the last save,
 			' are written.
 			If node(_ColIDs.Level) >= 98 And node(_ColIDs.Level) <= 100 And IsDate(node(_ColIDs.LastModification)) Then
@@ -174,9 +171,10 @@ Partial Public Class Form1
 									' task.
 									CompletedPercent = WorkNode.ParentNode(_ColIDs.CompletedPercent).ToString
 								End If
-								' Line breaks in the note become "|" so each record stays on one
-								' CSV line.
-								Dim Note As String = Replace(WorkNode(_ColIDs.Note).ToString, vbCrLf, "|")
+								' Line breaks in the note (also a lone line feed or carriage return)
+								' become "|" so each record stays on one CSV line; quotes are doubled
+								' so the quoted field keeps its end.
+								Dim Note As String = Replace(Replace(Replace(Replace(WorkNode(_ColIDs.Note).ToString, vbCrLf, "|"), vbLf, "|"), vbCr, "|"), """", """""")
 
 								' Capacity defaults to 100 when the cell is DBNull.
 								Dim Capacity As String = "100"

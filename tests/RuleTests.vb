@@ -262,16 +262,20 @@ sqlite3 ""$R/en/english.res"" ""INSERT INTO Strings VALUES ('Leer', '*'), ('Summ
         W.Execute(N(99, 10, 3, 1, 3))      ' leere Zeile
         W.Execute(N(98, 10, 3, 1, 1))      ' Balken ohne Änderung
         Assert.That(File.Exists(Store) Or W.ValuesToStore, [Is].False)
+        Directory.CreateDirectory(Store)   ' Speicherdatei nicht schreibbar: der Fehler kommt an, nichts gilt als gespeichert
+        Assert.That(Sub() W.Execute(T4), Throws.Exception)
+        Assert.That(W.ValuesToStore, [Is].False)
+        Directory.Delete(Store)
         W.Execute(T4)
         W.Execute(T4)                      ' gleiche Zeile direkt danach: nicht noch einmal
         F.treeList.BeginUnboundLoad()
-        T3.SetValue(F.ColIDs.Note, "Migration" & vbCrLf & "über Nacht")
+        T3.SetValue(F.ColIDs.Note, "Migration" & vbCrLf & "über ""Nacht""" & vbLf & "fertig; gut")
         F.treeList.EndUnboundLoad()
         W.Execute(T3)
         Assert.That(W.ValuesToStore, [Is].True)
         Assert.That(File.ReadAllLines(Store), [Is].EqualTo({
             """" & T4.Id & """;""20"";""1"";""2"";""1"";""4"";""R1"";""01.12.2026 09:00:00"";""01.12.2026 10:30:00"";""100"";""01:30"";""10"";""Einführung"";""01.12.2026 10:30:00"";""keep""",
-            """" & T3.Id & """;""10"";""1"";""4"";""1"";""3"";""R1"";""10.11.2026 22:00:00"";""11.11.2026 01:30:00"";""100"";""03:30"";""100"";""Migration|über Nacht"";""11.11.2026 01:35:00"";""keep"""}))
+            """" & T3.Id & """;""10"";""1"";""4"";""1"";""3"";""R1"";""10.11.2026 22:00:00"";""11.11.2026 01:30:00"";""100"";""03:30"";""100"";""Migration|über """"Nacht""""|fertig; gut"";""11.11.2026 01:35:00"";""keep"""}))
     End Sub
 
     <Test>
