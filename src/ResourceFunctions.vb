@@ -70,11 +70,11 @@ Module ResourceFunctions
         Next
 
         ' The selection is restored only while the list filter is on. Row 0 is deselected first so
-        ' only the saved rows stay selected.
-        If Form1.Filters.ListDurationPerDay = True Then
+        ' only the saved rows stay selected; saved rows past the end of a shorter list are dropped.
+        If Form1.Filters.ListDurationPerDay = True AndAlso Form1.Lst_DurationPerDay.Rows.Count > 0 Then
             Form1.Lst_DurationPerDay.Rows(0).Selected = False
             For Each SelectedRow As Integer In SelectedCellsRow
-                Form1.Lst_DurationPerDay.Rows(SelectedRow).Selected = True
+                If SelectedRow < Form1.Lst_DurationPerDay.Rows.Count Then Form1.Lst_DurationPerDay.Rows(SelectedRow).Selected = True
             Next
         End If
         TreeList.Selection.Set(SelectedNode)

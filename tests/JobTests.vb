@@ -145,6 +145,13 @@ Public Class JobTests
         Dim Shown = Nodes(F).Where(Function(n) n.Visible AndAlso n(F.ColIDs.Level) = 99 AndAlso IsDate(n(F.ColIDs.tBegin_act))).ToList
         Assert.That(Shown.Count, [Is].EqualTo(1))
         Assert.That(CDate(Shown(0)(F.ColIDs.tBegin_act)).Date, [Is].EqualTo(#11/3/2026#))
+        ' the last day selected as well, then its only time deleted: the list gets shorter than the selection
+        F.Lst_DurationPerDay.Rows(4).Selected = True
+        Dim Last = Nodes(F).First(Function(n) n(F.ColIDs.Level) = 99 AndAlso IsDate(n(F.ColIDs.tBegin_act)) AndAlso CDate(n(F.ColIDs.tBegin_act)).Date = #11/2/2026#)
+        F.treeList.FocusedNode = Last
+        F.treeList.Selection.Set(Last)
+        F.iDelete.PerformClick()
+        Assert.That(F.Lst_DurationPerDay.Rows.Count, [Is].EqualTo(4))
         F.Btn_FilterDurationPerDay.PerformClick()
         Assert.That(F.Filters.ListDurationPerDay, [Is].False)
         Assert.That(Nodes(F).Where(Function(n) n.Visible AndAlso n(F.ColIDs.Level) = 99 AndAlso IsDate(n(F.ColIDs.tBegin_act))).Count, [Is].GreaterThan(1))
