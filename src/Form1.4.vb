@@ -61,10 +61,15 @@ Partial Public Class Form1
         End If
 
         ''''''''''''''''''''''''''''''' tempoary file ''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        Dim SW As New StreamWriter(StoreFilename, True, System.Text.Encoding.UTF8)
+        Dim SW As StreamWriter = Nothing
         ' StreamWriter opens with append set to True, so an existing file of the same name gets
         ' the two lines added to its end. Each value is written in double quotes on its own line:
-        ' the database name first, then the resource number.
+        ' the database name first, then the resource number. A file that cannot be created is
+        ' reported below.
+        Try
+            SW = New StreamWriter(StoreFilename, True, System.Text.Encoding.UTF8)
+        Catch
+        End Try
         If My.Computer.FileSystem.GetFileInfo(StoreFilename).Exists = True Then
             SW.Write("""" + DBName + """" + vbNewLine)
             SW.Write("""" + Res.ID_No + """" + vbNewLine)
@@ -93,12 +98,12 @@ Partial Public Class Form1
             Try
                 Dim TimeTrackingProperties As New TimeTrackingProperties
                 Dim X As New Xml.Serialization.XmlSerializer(TimeTrackingProperties.GetType)
-                Dim TimeTrackingSettingsStr As New StreamReader(TimeTrackingSettingsFilename)
                 ' Any failure while reading or applying the settings file is caught and ignored.
                 ' The settings applied before the failure stay in effect, and the steps after this
                 ' block still run.
-                TimeTrackingProperties = X.Deserialize(TimeTrackingSettingsStr)
-                TimeTrackingSettingsStr.Close()
+                Using TimeTrackingSettingsStr As New StreamReader(TimeTrackingSettingsFilename)
+                    TimeTrackingProperties = X.Deserialize(TimeTrackingSettingsStr)
+                End Using
 
                 If TimeTrackingProperties.WindowState = FormWindowState.Maximized Then
                     Me.WindowState = FormWindowState.Maximized
@@ -175,9 +180,9 @@ Partial Public Class Form1
             Try
                 Dim ExpandedTasksIDs As New List(Of TaskID)
                 Dim X As New Xml.Serialization.XmlSerializer(ExpandedTasksIDs.GetType)
-                Dim ExpandedTaskStr As New StreamReader(OpenTasksFilename)
-                ExpandedTasksIDs = X.Deserialize(ExpandedTaskStr)
-                ExpandedTaskStr.Close()
+                Using ExpandedTaskStr As New StreamReader(OpenTasksFilename)
+                    ExpandedTasksIDs = X.Deserialize(ExpandedTaskStr)
+                End Using
 
                 '''''''''''''''' expand previously open tasks '''''''''''''''''''
                 Dim ExpandNode = New RestoreExpandedTask(ColIDs, ExpandedTasksIDs)
@@ -233,6 +238,7 @@ Partial Public Class Form1
                     Col.width = ColWidth
                 End If
             Next
+            DateBoldFont.Dispose()
         Else
             ' Only the designer widths are scaled for HiDPI. Widths from a saved layout are used
             ' as stored and are not scaled again.
