@@ -198,6 +198,8 @@ sqlite3 ""$R/en/english.res"" ""INSERT INTO Strings VALUES ('Leer', '*'), ('Summ
             Assert.That(Tools.Begin_of_next_Workday(F), [Is].EqualTo(Today.AddDays(2).AddHours(10)))
             Cal(d) = "07:15"
             Assert.That(Tools.Begin_of_next_Workday(F), [Is].EqualTo(Today.AddMinutes(435)))
+            Cal(d) = "13:45"
+            Assert.That(Tools.Begin_of_next_Workday(F), [Is].EqualTo(Today.AddMinutes(825)))
         Finally
             F.Res.MainCalendar = Saved
         End Try
