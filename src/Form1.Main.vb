@@ -100,7 +100,7 @@ Partial Public Class Form1
         DBName = My.Computer.Registry.GetValue(RegRoot & "Files", "File", "")
         Profile_Path_local = My.Computer.Registry.GetValue(RegRoot & "Files", "Profile_Path_local", "")
         ' A missing ConnType falls back to 2 (Access). Only 1, 2 and 3 are handled below.
-        ConnType = My.Computer.Registry.GetValue(RegRoot & "Files", "ConnType", 2)
+        ConnType = My.Computer.Registry.GetValue(RegRoot & "Files", "ConnType", X_CONN_JET)
 
         'Connect to database
         '****************************************************************************************************
@@ -112,11 +112,11 @@ Partial Public Class Form1
         Reg = My.Computer.Registry.CurrentUser.OpenSubKey(RegRootShort & "Files", True)
 
         Select Case ConnType
-            Case 2
+            Case X_CONN_JET
                 'MSAccess
                 DBName += ".apl"
                 Connection.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Data_Path & "\" & DBName & ";Persist Security Info=True"
-            Case 1
+            Case X_CONN_SQL
                 'MS-SQL-Server
                 server_str = My.Computer.Registry.GetValue(RegRoot & "Files", "ServerDBName", "")
                 servername = My.Computer.Registry.GetValue(RegRoot & "Files", "ServerName", "")
@@ -143,7 +143,7 @@ Partial Public Class Form1
                     Reg.DeleteValue("PW")
                 Catch
                 End Try
-            Case 3
+            Case X_CONN_MYSQL
                 'MySQL-Server
                 server_str = My.Computer.Registry.GetValue(RegRoot & "Files", "ServerDBName", "")
                 servername = My.Computer.Registry.GetValue(RegRoot & "Files", "ServerName", "")
@@ -188,12 +188,12 @@ Partial Public Class Form1
             ' The message names the file path for Access and the server database name for SQL
             ' Server or MySQL.
             Select Case ConnType
-                Case 2
+                Case X_CONN_JET
                     MessageBoxEx.Show(Tools.fTrans("Fehler beim Öffnen"), _
                                       Tools.fTrans("Die Datenbank") & " '" & Data_Path & "\" & DBName & "' " & Tools.fTrans("konnte nicht geöffnet werden!"), _
                                       Tools.fTrans("Fehler: ") & ex.Message, _
                                       MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, 9999, "", False)
-                Case 1, 3
+                Case X_CONN_SQL, X_CONN_MYSQL
                     MessageBoxEx.Show(Tools.fTrans("Fehler beim Öffnen"), _
                                       Tools.fTrans("Die Datenbank") & " '" & server_str & "' " & Tools.fTrans("konnte nicht geöffnet werden!"), _
                                       Tools.fTrans("Fehler: ") & ex.Message, _
@@ -255,12 +255,12 @@ Partial Public Class Form1
             ' Errors from loading or filling are reported against the same file or database name
             ' used for the connection.
             Select Case ConnType
-                Case 2
+                Case X_CONN_JET
                     MessageBoxEx.Show(Tools.fTrans("Fehler beim Öffnen"), _
                                       Tools.fTrans("Beim Öffnen der Datenbank '") & Data_Path & "\" & DBName & Tools.fTrans("' ist ein Fehler aufgetreten!"), _
                                       Tools.fTrans("Fehler: ") & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, 9999, "", False)
                     System.Environment.Exit(0)
-                Case 1, 3
+                Case X_CONN_SQL, X_CONN_MYSQL
                     MessageBoxEx.Show(Tools.fTrans("Fehler beim Öffnen"), _
                                       Tools.fTrans("Beim Öffnen der Datenbank '") & server_str & Tools.fTrans("' ist ein Fehler aufgetreten!"), _
                                       Tools.fTrans("Fehler: ") & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, 9999, "", False)

@@ -85,9 +85,9 @@ Partial Public Class Form1
             End If
         End If
 
-        ' Image index 2 marks a running timer. Its colours replace the editable and green
+        ' Image iStop marks a running timer. Its colours replace the editable and green
         ' backgrounds set above.
-        If e.Node.ImageIndex = 2 Then
+        If e.Node.ImageIndex = ImageIndx.iStop Then
             e.Appearance.ForeColor = Color.Black
             e.Appearance.BackColor = Color.MistyRose
         End If
@@ -229,7 +229,7 @@ Partial Public Class Form1
                     ' recent change below shows them again.
                     If e.Node.ParentNode(ColIDs.Completed) Then Show = False
                 End If
-                If e.Node.ImageIndex = 2 Then 'timer is running
+                If e.Node.ImageIndex = ImageIndx.iStop Then 'timer is running
                     Show = True
                 End If
 
@@ -286,16 +286,16 @@ Partial Public Class Form1
 
         ElseIf hitInfo.HitInfoType = HitInfoType.SelectImage Then
             'hier für das Ausführ/Pause-Icon
-            If hitInfo.Node.SelectImageIndex = 1 Then
+            If hitInfo.Node.SelectImageIndex = ImageIndx.iStart Then
                 hintCell = fTrans("Zeitmessung starten")
                 showHint = True
-            ElseIf hitInfo.Node.SelectImageIndex = 2 Then
+            ElseIf hitInfo.Node.SelectImageIndex = ImageIndx.iStop Then
                 hintCell = fTrans("Zeitmessung stoppen")
                 showHint = True
-            ElseIf hitInfo.Node.SelectImageIndex = 4 Then
+            ElseIf hitInfo.Node.SelectImageIndex = ImageIndx.FolderWithTime Then
                 hintCell = fTrans("Vorgang mit erfassten Zeiten")
                 showHint = True
-            ElseIf hitInfo.Node.SelectImageIndex = 3 Then
+            ElseIf hitInfo.Node.SelectImageIndex = ImageIndx.FolderWithoutTime Then
                 hintCell = fTrans("Vorgang ohne erfasste Zeiten")
                 showHint = True
             End If
@@ -340,9 +340,9 @@ Partial Public Class Form1
     Private Sub treeList_SelectImageClick(sender As Object, e As DevExpress.XtraTreeList.NodeClickEventArgs) Handles treeList.SelectImageClick
         Dim TimerNode As TreeListNode
         If treeList.FocusedNode Is Nothing Then Exit Sub
-        ' Index 1 starts a timer. The parent holding the timer icon is first turned into a plain
+        ' Image iStart starts a timer. The parent holding the timer icon is first turned into a plain
         ' time node and saved.
-        If treeList.FocusedNode.ImageIndex = 1 Then
+        If treeList.FocusedNode.ImageIndex = ImageIndx.iStart Then
             TimerNode = treeList.FindNode(Function(n As TreeListNode) n Is treeList.FocusedNode.ParentNode)
             If Not TimerNode Is Nothing Then
                 TimerIsRunning = False
@@ -353,8 +353,8 @@ Partial Public Class Form1
                     TreeViewFunctions.StoreValues(StoreFilename, treeList, ColIDs, Res)
                 End If
             End If
-            treeList.FocusedNode.ImageIndex = 2
-            treeList.FocusedNode.SelectImageIndex = 2
+            treeList.FocusedNode.ImageIndex = ImageIndx.iStop
+            treeList.FocusedNode.SelectImageIndex = ImageIndx.iStop
 
             ' Timers run only in real time, so the mode is forced before the start is set.
             If treeList.FocusedNode(ColIDs.Worktime_Realtime) <> Tools.sRealtime Then
@@ -365,7 +365,7 @@ Partial Public Class Form1
             treeList.FocusedNode.SetValue(ColIDs.tBegin_act, Tools.RemoveSeconds(Now))
             treeList.FocusedNode.SetValue(ColIDs.Capacity, 100)
             TimerIsRunning = True
-        ElseIf treeList.FocusedNode.ImageIndex = 2 Then
+        ElseIf treeList.FocusedNode.ImageIndex = ImageIndx.iStop Then
             'aktualisieren
             TimerIsRunning = False
             ' Stopping clears the icons, and the tree is saved only when the time node was added.

@@ -571,9 +571,9 @@ L0:
                 If SqlRead_OvertimeCals.Item("Beginn") < Date_EndRangeOfCal And SqlRead_OvertimeCals.Item("Fällig") > Date_EarlyEndofReadingCalendar Then
                     OvertimeCal = Calendars.Find(Function(x) x.Name = SqlRead_OvertimeCals.Item("Bezeichn"))
                     If Not IsNothing(OvertimeCal) Then
-                        ' Kennung 210 rows use mode 1, which overwrites the span with the named
+                        ' Kennung 210 rows use X_Replace, which overwrites the span with the named
                         ' calendar's minutes. A missing calendar is reported and skipped.
-                        Add_Special_Overtime_Calendar(OvertimeCal, SqlRead_OvertimeCals.Item("Beginn"), SqlRead_OvertimeCals.Item("Fällig"), tWorkMinutes, Date_EarlyEndofReadingCalendar, Date_EndRangeOfCal, 1)
+                        Add_Special_Overtime_Calendar(OvertimeCal, SqlRead_OvertimeCals.Item("Beginn"), SqlRead_OvertimeCals.Item("Fällig"), tWorkMinutes, Date_EarlyEndofReadingCalendar, Date_EndRangeOfCal, X_Replace)
                     Else
                         MessageBoxEx.Show(fTrans("Kalender nicht gefunden!"), _
                                 fTrans("Der in der Zeile 'Spezielle Kalender' zugeordnete Kalender") & " '" & SqlRead_OvertimeCals.Item("Bezeichn").ToString & "' " & vbLf & _
@@ -598,9 +598,9 @@ L0:
                 If SqlRead_Absences.Item("Beginn") < Date_EndRangeOfCal And SqlRead_Absences.Item("Fällig") > Date_EarlyEndofReadingCalendar Then
                     AbsenceCalendar = Calendars.Find(Function(x) x.Name = SqlRead_Absences.Item("Bezeichn"))
                     If Not IsNothing(AbsenceCalendar) Then
-                        ' Kennung 220 rows use mode 0, which only adds the named calendar's
+                        ' Kennung 220 rows use X_Add, which only adds the named calendar's
                         ' working minutes. A missing calendar is skipped without a message.
-                        Add_Special_Overtime_Calendar(AbsenceCalendar, SqlRead_Absences.Item("Beginn"), SqlRead_Absences.Item("Fällig"), tWorkMinutes, Date_EarlyEndofReadingCalendar, Date_EndRangeOfCal, 0)
+                        Add_Special_Overtime_Calendar(AbsenceCalendar, SqlRead_Absences.Item("Beginn"), SqlRead_Absences.Item("Fällig"), tWorkMinutes, Date_EarlyEndofReadingCalendar, Date_EndRangeOfCal, X_Add)
                     End If
                 End If
             End If
@@ -620,8 +620,8 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' Lays a calendar over the resource string for pBeginRangeOfCal to pEndRangeOfCal. Mode 1
-    ''' replaces that span with the calendar's minutes. Mode 0 writes only the calendar's runs of
+    ''' Lays a calendar over the resource string for pBeginRangeOfCal to pEndRangeOfCal. X_Replace
+    ''' replaces that span with the calendar's minutes. X_Add writes only the calendar's runs of
     ''' "1" and leaves the other minutes as they are. Any other mode changes nothing.
     ''' </summary>
     Private Sub Add_Special_Overtime_Calendar(ByVal Calendar As Calendar, ByVal pBeginRangeOfCal As Date, ByVal pEndRangeOfCal As Date, _
@@ -674,13 +674,13 @@ L0:
                 FirstWorkingMinute = 1
             End If
 
-            If Mode = 1 Then
+            If Mode = X_Replace Then
                 ' Mid with length Int32.MaxValue replaces as many characters as the source
                 ' supplies. Here that is LastCalendarMinute - FirstWorkingMinute, the period
                 ' length in minutes, and the string never grows.
                 Mid(WorkingMinutes, FirstWorkingMinute, Int32.MaxValue) = _
                     Mid(OvertimeCalendarMinutes, FirstCalendarMinute, LastCalendarMinute - FirstWorkingMinute)
-            ElseIf Mode = 0 Then
+            ElseIf Mode = X_Add Then
                 Dim q As Integer
                 Dim w As Integer
                 Dim FirstZeroMinuteofCalendar As Integer
