@@ -233,7 +233,7 @@ Partial Public Class Form1
         treeList.OptionsBehavior.EnableFiltering = True
     End Sub
     Private Sub iDelete_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles iDelete.ItemClick
-        Dim oArrayList As New List(Of TreeListNode)
+        Dim oDeleteNodes As New List(Of TreeListNode)
         ' Node reloading stays locked during the changes and is released in Finally, even if
         ' storing or recalculation throws.
         treeList.LockReloadNodes()
@@ -243,7 +243,7 @@ Partial Public Class Form1
             ' without work time only has its begin and end cleared.
             If Node(ColIDs.Level) = 99 Then
                 If Node(ColIDs.Work_act) <> "" Then
-                    oArrayList.Add(Node)
+                    oDeleteNodes.Add(Node)
                 Else
                     Node.SetValue(ColIDs.tBegin_act, "")
                     Node.SetValue(ColIDs.tEnd_act, "")
@@ -253,7 +253,7 @@ Partial Public Class Form1
 
         Try
             Dim oNode As TreeListNode = Nothing
-            For Each TmpNode In oArrayList
+            For Each TmpNode In oDeleteNodes
                 ' Level 100 flags the row as deleted, and the modification time is stamped before
                 ' StoreValues is called with the store file.
                 TmpNode.SetValue(ColIDs.Level, 100)
@@ -335,7 +335,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Changing the level expands the tree again to the new depth.
     ''' </summary>
-    Private Sub iLevel_EditValueChanged_1(sender As System.Object, e As System.EventArgs) Handles iLevel.EditValueChanged
+    Private Sub iLevel_EditValueChanged(sender As System.Object, e As System.EventArgs) Handles iLevel.EditValueChanged
         Dim oExpandNodesToLevel As New ExpandToLevel
         treeList.NodesIterator.DoOperation(oExpandNodesToLevel)
     End Sub

@@ -214,14 +214,14 @@ Partial Public Class Form1
                     If Not Filters.All_Times Then
                         'herausfinden, ob es sich um die kürzerste Zeit handelt
                         If e.Node.ParentNode(ColIDs.Level) = 98 Then
-                            Dim classTime As Int64, classTimeMax As Int32
+                            Dim TimeNo As Int64, TimeNoMax As Int32
                             Dim ThisTimeNode As TreeListNode
-                            classTimeMax = 0
+                            TimeNoMax = 0
                             For Each ThisTimeNode In e.Node.ParentNode.Nodes
-                                classTime = Val(Replace(ThisTimeNode(ColIDs.Name), fTrans("Zeit"), ""))
-                                If classTime > classTimeMax Then classTimeMax = classTime
+                                TimeNo = Val(Replace(ThisTimeNode(ColIDs.Name), fTrans("Zeit"), ""))
+                                If TimeNo > TimeNoMax Then TimeNoMax = TimeNo
                             Next
-                            If Val(Replace(e.Node(ColIDs.Name), fTrans("Zeit"), "")) < classTimeMax - 1 Then Show = False
+                            If Val(Replace(e.Node(ColIDs.Name), fTrans("Zeit"), "")) < TimeNoMax - 1 Then Show = False
 
                         End If
                     End If

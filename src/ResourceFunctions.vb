@@ -13,7 +13,7 @@ Module ResourceFunctions
         ' whose text equals Res.ID_No. No rows, or only null values, give False.
         Dim SqlCommand_CheckInputID As New OleDb.OleDbCommand
         Dim sSQL As String
-        Dim pID_ListentrennerDecimal As String
+        Dim sID_Nr As String
         Dim bMatch As Boolean = False
 
         SqlCommand_CheckInputID.Connection = Connection
@@ -25,8 +25,8 @@ Module ResourceFunctions
 
         Do While SqlRead_CheckInputID.Read = True
             If Not IsDBNull(SqlRead_CheckInputID.Item("ID_Nr")) Then
-                pID_ListentrennerDecimal = SqlRead_CheckInputID.Item("ID_Nr").ToString
-                If pID_ListentrennerDecimal = Res.ID_No Then
+                sID_Nr = SqlRead_CheckInputID.Item("ID_Nr").ToString
+                If sID_Nr = Res.ID_No Then
                     bMatch = True
                     Exit Do
                 End If
@@ -84,7 +84,7 @@ Module ResourceFunctions
     Public Function Read_Calendars_from_DB(ByVal Connection As OleDb.OleDbConnection) As List(Of Calendar)
 
         Dim Calendars As New List(Of Calendar)
-        Dim Minutes_per_Day As Integer = 2
+        Dim CalendarDay_OADate As Integer = 2
         Dim sSQL As String
         Dim SqlCommand As OleDb.OleDbCommand
         Dim SqlCommand_DateTimes As OleDb.OleDbCommand
@@ -141,12 +141,12 @@ Module ResourceFunctions
                             ' Vor_ID is the weekday number of the row. Day 1 starts at offset 0,
                             ' day 2 at 1440, and so on.
                             day = (SqlRead_DateTimes.Item("Vor_ID") - 1) * 1440
-                            ' The OLE Automation value minus Minutes_per_Day (2), times 1440, is
+                            ' The OLE Automation value minus CalendarDay_OADate (2, 01.01.1900), times 1440, is
                             ' the minute of the day only when the time is stored on OA day 2.
                             ' Example: 08:00 gives 0.3333 × 1440 = 480, plus 1440 for Vor_ID 2 =
                             ' 1920.
-                            WeekBegin = day + CInt((SqlRead_DateTimes.Item("Beginn").toOADate - Minutes_per_Day) * 1440)
-                            WeekEnd = day + CInt((SqlRead_DateTimes.Item("Fällig").toOADate - Minutes_per_Day) * 1440)
+                            WeekBegin = day + CInt((SqlRead_DateTimes.Item("Beginn").toOADate - CalendarDay_OADate) * 1440)
+                            WeekEnd = day + CInt((SqlRead_DateTimes.Item("Fällig").toOADate - CalendarDay_OADate) * 1440)
                             ' Mid writes positions WeekBegin to WeekEnd - 1, so an end at 10080 is
                             ' raised by one to include the last minute of the week.
                             If WeekEnd = 10080 Then WeekEnd = 10080 + 1
@@ -489,12 +489,12 @@ L0:
     Public Sub Add_WorkingTimes_to_Res(ByRef Res As Resource, ByVal Calendars As List(Of Calendar), ByVal Holidays_Real As List(Of Absence), _
                                         ByVal Absences As List(Of Absence), ByVal Connection As OleDb.OleDbConnection)
 
-        Dim Date_EarlyEndofReadingCalendar As Date
+        Dim Date_BeginRangeOfCal As Date
         Dim Date_Currently As Date
         Dim Date_EndRangeOfCal As Date
 
         Date_Currently = Now
-        Date_EarlyEndofReadingCalendar = Date_Currently.AddYears(-2)
+        Date_BeginRangeOfCal = Date_Currently.AddYears(-2)
         Date_EndRangeOfCal = Date_Currently.AddYears(+1)
 
         Dim SqlCommand_MainCalendar As New OleDb.OleDbCommand
@@ -536,10 +536,10 @@ L0:
 
         ' The start is moved back to a Monday at midnight so the weekly strings line up with the
         ' start of the range.
-        Do Until Date_EarlyEndofReadingCalendar.DayOfWeek = DayOfWeek.Monday
-            Date_EarlyEndofReadingCalendar = DateAdd(DateInterval.Day, -1, Date_EarlyEndofReadingCalendar)
+        Do Until Date_BeginRangeOfCal.DayOfWeek = DayOfWeek.Monday
+            Date_BeginRangeOfCal = DateAdd(DateInterval.Day, -1, Date_BeginRangeOfCal)
         Loop
-        Date_EarlyEndofReadingCalendar = Date_EarlyEndofReadingCalendar.Date
+        Date_BeginRangeOfCal = Date_BeginRangeOfCal.Date
 
         ' The end is moved forward to a Sunday at midnight.
         Do Until Date_EndRangeOfCal.DayOfWeek = DayOfWeek.Sunday
@@ -548,7 +548,7 @@ L0:
         Date_EndRangeOfCal = Date_EndRangeOfCal.Date
 
         Dim maxMinutes As Integer
-        maxMinutes = DateDiff(DateInterval.Minute, Date_EarlyEndofReadingCalendar, Date_EndRangeOfCal)
+        maxMinutes = DateDiff(DateInterval.Minute, Date_BeginRangeOfCal, Date_EndRangeOfCal)
 
         Dim tWorkMinutes As String = Res.MainCalendar.WorkingMinutes
         ' Doubling keeps the length a whole number of weeks, so every week stays aligned. It stops
@@ -568,12 +568,12 @@ L0:
         Do While SqlRead_OvertimeCals.Read = True
             If Not IsDBNull(SqlRead_OvertimeCals.Item("Beginn")) Then
                 ' Only special periods that overlap the range are applied.
-                If SqlRead_OvertimeCals.Item("Beginn") < Date_EndRangeOfCal And SqlRead_OvertimeCals.Item("Fällig") > Date_EarlyEndofReadingCalendar Then
+                If SqlRead_OvertimeCals.Item("Beginn") < Date_EndRangeOfCal And SqlRead_OvertimeCals.Item("Fällig") > Date_BeginRangeOfCal Then
                     OvertimeCal = Calendars.Find(Function(x) x.Name = SqlRead_OvertimeCals.Item("Bezeichn"))
                     If Not IsNothing(OvertimeCal) Then
                         ' Kennung 210 rows use X_Replace, which overwrites the span with the named
                         ' calendar's minutes. A missing calendar is reported and skipped.
-                        Add_Special_Overtime_Calendar(OvertimeCal, SqlRead_OvertimeCals.Item("Beginn"), SqlRead_OvertimeCals.Item("Fällig"), tWorkMinutes, Date_EarlyEndofReadingCalendar, Date_EndRangeOfCal, X_Replace)
+                        Add_Special_Overtime_Calendar(OvertimeCal, SqlRead_OvertimeCals.Item("Beginn"), SqlRead_OvertimeCals.Item("Fällig"), tWorkMinutes, Date_BeginRangeOfCal, Date_EndRangeOfCal, X_Replace)
                     Else
                         MessageBoxEx.Show(fTrans("Kalender nicht gefunden!"), _
                                 fTrans("Der in der Zeile 'Spezielle Kalender' zugeordnete Kalender") & " '" & SqlRead_OvertimeCals.Item("Bezeichn").ToString & "' " & vbLf & _
@@ -595,12 +595,12 @@ L0:
 
         Do While SqlRead_Absences.Read = True
             If Not IsDBNull(SqlRead_Absences.Item("Beginn")) Then
-                If SqlRead_Absences.Item("Beginn") < Date_EndRangeOfCal And SqlRead_Absences.Item("Fällig") > Date_EarlyEndofReadingCalendar Then
+                If SqlRead_Absences.Item("Beginn") < Date_EndRangeOfCal And SqlRead_Absences.Item("Fällig") > Date_BeginRangeOfCal Then
                     AbsenceCalendar = Calendars.Find(Function(x) x.Name = SqlRead_Absences.Item("Bezeichn"))
                     If Not IsNothing(AbsenceCalendar) Then
                         ' Kennung 220 rows use X_Add, which only adds the named calendar's
                         ' working minutes. A missing calendar is skipped without a message.
-                        Add_Special_Overtime_Calendar(AbsenceCalendar, SqlRead_Absences.Item("Beginn"), SqlRead_Absences.Item("Fällig"), tWorkMinutes, Date_EarlyEndofReadingCalendar, Date_EndRangeOfCal, X_Add)
+                        Add_Special_Overtime_Calendar(AbsenceCalendar, SqlRead_Absences.Item("Beginn"), SqlRead_Absences.Item("Fällig"), tWorkMinutes, Date_BeginRangeOfCal, Date_EndRangeOfCal, X_Add)
                     End If
                 End If
             End If
@@ -610,11 +610,11 @@ L0:
 
         'Feiertage als Sonntage hinzufügen:
 
-        Remove_Holidays_Absences(Res.MainCalendar.HolidaysEnabled, tWorkMinutes, Date_EarlyEndofReadingCalendar, Date_EndRangeOfCal, Holidays_Real, Absences)
+        Remove_Holidays_Absences(Res.MainCalendar.HolidaysEnabled, tWorkMinutes, Date_BeginRangeOfCal, Date_EndRangeOfCal, Holidays_Real, Absences)
 
         ' The string is final here. Holidays and absences were cleared after the special
         ' calendars, so they override any working minutes those set.
-        Dim WorketimeColl As New WorkingMinutes(tWorkMinutes, Date_EarlyEndofReadingCalendar, Date_EndRangeOfCal)
+        Dim WorketimeColl As New WorkingMinutes(tWorkMinutes, Date_BeginRangeOfCal, Date_EndRangeOfCal)
         Res.WorkingMinutes = WorketimeColl
 
     End Sub
@@ -683,9 +683,9 @@ L0:
             ElseIf Mode = X_Add Then
                 Dim q As Integer
                 Dim w As Integer
-                Dim FirstZeroMinuteofCalendar As Integer
-                Dim LastZeroMinuteofCalendar As Integer
-                Dim NewFirstZero As Boolean
+                Dim RunBeginMinuteofCalendar As Integer
+                Dim RunEndMinuteofCalendar As Integer
+                Dim PeriodEndReached As Boolean
 
                 q = FirstCalendarMinute
                 Do While q < OvertimeCalendarMinutes.Length
@@ -695,34 +695,34 @@ L0:
                     If w <= 0 Then
                         Exit Sub
                     Else
-                        FirstZeroMinuteofCalendar = w
+                        RunBeginMinuteofCalendar = w
                     End If
 
                     ' The run ends at the next "0" (exclusive), or at the end of the string when none
                     ' follows.
-                    LastZeroMinuteofCalendar = InStr(w, OvertimeCalendarMinutes, "0")
-                    If LastZeroMinuteofCalendar <= 0 Then
-                        LastZeroMinuteofCalendar = OvertimeCalendarMinutes.Length + 1
+                    RunEndMinuteofCalendar = InStr(w, OvertimeCalendarMinutes, "0")
+                    If RunEndMinuteofCalendar <= 0 Then
+                        RunEndMinuteofCalendar = OvertimeCalendarMinutes.Length + 1
                     End If
 
                     ' A run that would pass the period end is cut at LastCalendarMinute, and the
                     ' scan stops after writing it.
-                    If (FirstWorkingMinute - FirstCalendarMinute + LastZeroMinuteofCalendar) > LastCalendarMinute Then
-                        LastZeroMinuteofCalendar = LastZeroMinuteofCalendar - (FirstWorkingMinute - FirstCalendarMinute + LastZeroMinuteofCalendar - LastCalendarMinute)
-                        NewFirstZero = True
+                    If (FirstWorkingMinute - FirstCalendarMinute + RunEndMinuteofCalendar) > LastCalendarMinute Then
+                        RunEndMinuteofCalendar = RunEndMinuteofCalendar - (FirstWorkingMinute - FirstCalendarMinute + RunEndMinuteofCalendar - LastCalendarMinute)
+                        PeriodEndReached = True
                     End If
 
                     ' The run is shifted from calendar offsets to resource offsets by
                     ' FirstWorkingMinute - FirstCalendarMinute.
-                    If FirstWorkingMinute + FirstZeroMinuteofCalendar <= WorkingMinutes.Length And LastZeroMinuteofCalendar > FirstZeroMinuteofCalendar Then
-                        Mid(WorkingMinutes, FirstWorkingMinute + (FirstZeroMinuteofCalendar - FirstCalendarMinute), Int32.MaxValue) = StrDup(LastZeroMinuteofCalendar - FirstZeroMinuteofCalendar, "1")
+                    If FirstWorkingMinute + RunBeginMinuteofCalendar <= WorkingMinutes.Length And RunEndMinuteofCalendar > RunBeginMinuteofCalendar Then
+                        Mid(WorkingMinutes, FirstWorkingMinute + (RunBeginMinuteofCalendar - FirstCalendarMinute), Int32.MaxValue) = StrDup(RunEndMinuteofCalendar - RunBeginMinuteofCalendar, "1")
                     End If
-                    If NewFirstZero = True Then
+                    If PeriodEndReached = True Then
                         Exit Do
                     Else
-                        LastZeroMinuteofCalendar = LastZeroMinuteofCalendar + 1
+                        RunEndMinuteofCalendar = RunEndMinuteofCalendar + 1
                         ' Scanning resumes at the "0" that ended the run.
-                        q = LastZeroMinuteofCalendar
+                        q = RunEndMinuteofCalendar
                     End If
                 Loop
             End If

@@ -84,15 +84,15 @@ Module Tools
 
         Dim tFirstDay As DateTime = Form1.Res.WorkingMinutes.tFirstDay
         Dim St_1 As Integer = DateDiff(DateInterval.Minute, tFirstDay, tBegin)
-        ' The first minute of tFirstDay has no position in cn; counting starts with the next one.
+        ' The first minute of tFirstDay has no position in Minutes; counting starts with the next one.
         If St_1 = 0 Then St_1 = 1
         Dim St_2 As Integer = DateDiff(DateInterval.Minute, tFirstDay, tEnd)
         Dim Minuten As Integer = St_2 - St_1
         ' An end before the begin yields 0 rather than a negative span.
         If Minuten < 0 Then Return 0
-        ' cn holds one character per minute from tFirstDay, with "1" for working minutes. The
+        ' Minutes holds one character per minute from tFirstDay, with "1" for working minutes. The
         ' span's working minutes are the number of "1" characters, e.g. "01101" gives 5 - 2 = 3.
-        Dim sWork As String = Mid(Form1.Res.WorkingMinutes.cn, St_1, Minuten)
+        Dim sWork As String = Mid(Form1.Res.WorkingMinutes.Minutes, St_1, Minuten)
         Return Len(sWork) - Len(Replace(sWork, "1", ""))
     End Function
 
@@ -100,11 +100,11 @@ Module Tools
         'Ermittelt den Endzeitpunkt einer Arbeitszeit anhand der Kalenderangaben (Calendar)
 
         Dim BeginStunde As Long = DateDiff(DateInterval.Minute, Form1.Res.WorkingMinutes.tFirstDay, tBegin)
-        ' NthIndexOf skips index 0, so the part of cn starts one minute before the begin; the
+        ' NthIndexOf skips index 0, so the part of Minutes starts one minute before the begin; the
         ' index of the n-th working minute then adds directly to the begin offset as its end.
-        ' "00" stands for the two minutes before the first position of cn (the minute before
+        ' "00" stands for the two minutes before the first position of Minutes (the minute before
         ' tFirstDay and its first minute), so a begin at tFirstDay counts from there as well.
-        Dim EndeMinute As Integer = NthIndexOf(Mid("00" & Form1.Res.WorkingMinutes.cn, CInt(BeginStunde) + 1), "1", tWorkMinutes)
+        Dim EndeMinute As Integer = NthIndexOf(Mid("00" & Form1.Res.WorkingMinutes.Minutes, CInt(BeginStunde) + 1), "1", tWorkMinutes)
         Calc_Worktime_End = DateAdd(DateInterval.Minute, BeginStunde + EndeMinute, Form1.Res.WorkingMinutes.tFirstDay).AddSeconds(30)
 
     End Function

@@ -4,17 +4,17 @@
 Public Class WorkingMinutes
 
     ''' <summary>
-    ''' The working minutes arrive as a String and are stored in cn unparsed, so any conversion to a
+    ''' The working minutes arrive as a String and are stored in Minutes unparsed, so any conversion to a
     ''' number falls to the caller. There is no check that tFirstDay lies on or before tLastDay.
     ''' </summary>
     Public Sub New(ByVal WorkingMinutes As String, ByVal tFirstDay As Date, ByVal tLastDay As Date)
-        Me.cn = WorkingMinutes
+        Me.Minutes = WorkingMinutes
         Me.tFirstDay = tFirstDay
         Me.tLastDay = tLastDay
     End Sub
 
     Private _WorkingMinutes As String
-    Public Property cn() As String
+    Public Property Minutes() As String
         Get
             Return _WorkingMinutes
         End Get

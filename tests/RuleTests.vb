@@ -167,10 +167,10 @@ sqlite3 ""$R/en/english.res"" ""INSERT INTO Strings VALUES ('Leer', '*'), ('Summ
             C2.Close()
         End Try
         Dim Mon As Integer = DateDiff(DateInterval.Minute, R.WorkingMinutes.tFirstDay, #1/25/2027#)
-        Assert.That(Mid(R.WorkingMinutes.cn, Mon, 2880).Count(Function(ch) ch = "1"c), [Is].EqualTo(480))   ' Mo frei, Di 8 h
+        Assert.That(Mid(R.WorkingMinutes.Minutes, Mon, 2880).Count(Function(ch) ch = "1"c), [Is].EqualTo(480))   ' Mo frei, Di 8 h
         Dim Sat As Integer = DateDiff(DateInterval.Minute, R.WorkingMinutes.tFirstDay, #2/6/2027#)
-        Assert.That(Mid(R.WorkingMinutes.cn, Sat, 1440).Count(Function(ch) ch = "1"c), [Is].EqualTo(240))   ' 220 ab Mo 00:00: Sa 09-13
-        Assert.That(Mid(R.WorkingMinutes.cn, 1440, 1440).Count(Function(ch) ch = "1"c), [Is].EqualTo(0))   ' 210 seit 2000: erster Di frei
+        Assert.That(Mid(R.WorkingMinutes.Minutes, Sat, 1440).Count(Function(ch) ch = "1"c), [Is].EqualTo(240))   ' 220 ab Mo 00:00: Sa 09-13
+        Assert.That(Mid(R.WorkingMinutes.Minutes, 1440, 1440).Count(Function(ch) ch = "1"c), [Is].EqualTo(0))   ' 210 seit 2000: erster Di frei
     End Sub
 
     <Test>
