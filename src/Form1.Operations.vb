@@ -119,7 +119,6 @@ Partial Public Class Form1
             _TreeList = TreeList
             _ColIDs = ColIDs
             _Res = Res
-            _ValuesToStore = ValuesToStore
             _LastSaveTime = LastSaveTime
         End Sub
 

@@ -28,7 +28,6 @@ Partial Public Class Form1
     Private Sub Init_Files_and_Settings(ByRef TopVisibleNodeIndex_last As Integer)
 
 
-        Dim TmpProfilePath As Object = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\evvelin\A-Plan12\Files", "Profile_Path_local", "")
         ' Now.ToString follows the current culture, so spaces, colons, dots and both slashes are
         ' stripped. This keeps the timestamp usable as part of a file name whatever separators the
         ' culture uses.
@@ -38,9 +37,9 @@ Partial Public Class Form1
         BuildDateTimeString = BuildDateTimeString.Replace(".", "")
         BuildDateTimeString = BuildDateTimeString.Replace("\", "")
         BuildDateTimeString = BuildDateTimeString.Replace("/", "")
-        StoreFilename = TmpProfilePath & "\" & "$APlanTimeTracking" & "_" & BuildDateTimeString
+        StoreFilename = Profile_Path_local & "\" & "$APlanTimeTracking" & "_" & BuildDateTimeString
 
-        APlanPath = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\evvelin\A-Plan12\App Path", "", ""))
+        APlanPath = My.Computer.Registry.GetValue(RegRoot & "App Path", "", "")
 
         ' Both save flags are reset to "0" at the start of every session.
         My.Computer.Registry.SetValue(RegRoot & "TimeTracking", "Save", "0")
@@ -75,7 +74,7 @@ Partial Public Class Form1
             SW.Write("""" + Res.ID_No + """" + vbNewLine)
             SW.Close()
         Else
-            MessageBoxEx.Show(fTrans("Fehler bei temporärer Datei"), fTrans("Die Datei") + " '" + StoreFilename.ToString() + "' " + fTrans("konnte nicht angelegt werden!"), "", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, 9999, "", Nothing)
+            MessageBoxEx.Show(fTrans("Fehler bei temporärer Datei"), fTrans("Die Datei") + " '" + StoreFilename + "' " + fTrans("konnte nicht angelegt werden!"), "", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, 9999, "", Nothing)
             ' Environment.Exit ends the process at once, without running the form's closing
             ' events, so nothing from this session is saved.
             Environment.Exit(0)

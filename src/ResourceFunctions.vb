@@ -197,7 +197,7 @@ Module ResourceFunctions
 
                 ' A calendar with no day rows or no hours falls back to 5 days and 40 hours, so
                 ' HoursPerDay is never a division by zero: 40 / 5 = 8.
-                If rWorkingDaysPerWeek = 0 = True Or tWorkTime = 0 = True Then
+                If rWorkingDaysPerWeek = 0 Or tWorkTime = 0 Then
                     rWorkingDaysPerWeek = 5
                     tWorkTime = 40
                 End If
@@ -614,8 +614,7 @@ L0:
 
         ' The string is final here. Holidays and absences were cleared after the special
         ' calendars, so they override any working minutes those set.
-        Dim WorketimeColl As New WorkingMinutes(tWorkMinutes, Date_BeginRangeOfCal, Date_EndRangeOfCal)
-        Res.WorkingMinutes = WorketimeColl
+        Res.WorkingMinutes = New WorkingMinutes(tWorkMinutes, Date_BeginRangeOfCal, Date_EndRangeOfCal)
 
     End Sub
 
@@ -784,10 +783,9 @@ L0:
     ''' </summary>
     Public Sub Add_DurationPerDay_to_Coll(ByRef DurationPerDays As List(Of DurationPerDay), tDate As Date, tBegin_act As Date, tEnd_act As Date, tDuration As Single)
         Dim tDurationPerDay As DurationPerDay
-        Dim myDate As Date = tDate
-        Dim DurationPerDayentry As DurationPerDay = DurationPerDays.Find(Function(x) x.tDate = myDate)
+        Dim DurationPerDayentry As DurationPerDay = DurationPerDays.Find(Function(x) x.tDate = tDate)
         If IsNothing(DurationPerDayentry) = True Then
-            tDurationPerDay = New DurationPerDay(myDate, tBegin_act, tEnd_act, tDuration)
+            tDurationPerDay = New DurationPerDay(tDate, tBegin_act, tEnd_act, tDuration)
             DurationPerDays.Add(tDurationPerDay)
         Else
             DurationPerDayentry.tDuration = DurationPerDayentry.tDuration + tDuration

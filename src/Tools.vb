@@ -153,7 +153,7 @@ Fehler:
 
         On Error Resume Next
 
-        Conv_to_Dbl = CDbl(0)
+        Conv_to_Dbl = 0
         If IsDBNull(Value) Then
             Conv_to_Dbl = 0
         ElseIf IsNumeric(Value) Then
@@ -169,7 +169,7 @@ Fehler:
 
         On Error Resume Next
 
-        Conv_to_Bool = CBool(0)
+        Conv_to_Bool = False
         If IsDBNull(Value) Then
             Conv_to_Bool = False
         Else
