@@ -1,4 +1,4 @@
-' Ein kurzer Test je Aufgabe des Programms (design.md Abschnitt 6), durch Form1 wie beim Programmstart.
+' Ein kurzer Test je Aufgabe des Programms, durch Form1 wie beim Programmstart.
 Imports APlanTimeTracking
 
 <TestFixture, Apartment(Threading.ApartmentState.STA), NonParallelizable>
@@ -14,7 +14,7 @@ Public Class JobTests
         F.Dispose()
     End Sub
 
-    ' Job 1: start for the host's resource on each connection kind: its tasks, bars and booked times, the per-day list.
+    ' Start for the host's resource on each connection kind: its tasks, bars and booked times, the per-day list.
     <TestCase("mysql"), TestCase("access"), TestCase("sqlserver")>
     Public Sub Start_ShowsTheResourcesTasks(Kind As String)
         F = StartForm(Kind:=Kind)
@@ -27,7 +27,7 @@ Public Class JobTests
         Assert.That(F.treeList.Columns(F.ColIDs.tBegin_act).Caption, [Is].EqualTo("Beginn ist"))
     End Sub
 
-    ' Job 2: focusing a task bar shows its planned and actual totals in the side panel.
+    ' Focusing a task bar shows its planned and actual totals in the side panel.
     <Test>
     Public Sub FocusTask_ShowsTotals()
         F = StartForm()
@@ -38,7 +38,7 @@ Public Class JobTests
         Assert.That(F.Tbx_Work_Act.Text, [Is].EqualTo(Bar(F.ColIDs.Work_act)))
     End Sub
 
-    ' Job 3: book a time by begin and end: duration and work follow, a new empty row appears, the store file gets
+    ' Book a time by begin and end: duration and work follow, a new empty row appears, the store file gets
     ' the row, and the time overlapping the one booked before on 01.12. is marked.
     <Test>
     Public Sub BookTime_StoresRowAndAddsEmptyRow()
@@ -58,7 +58,7 @@ Public Class JobTests
         Assert.That(F.iSaveExit.Enabled, [Is].True)
     End Sub
 
-    ' Job 4: marking a bar completed sets 100 % and stores it as "completed".
+    ' Marking a bar completed sets 100 % and stores it as "completed".
     <Test>
     Public Sub CompleteBar_StoredAsCompleted()
         F = StartForm()
@@ -68,7 +68,7 @@ Public Class JobTests
         Assert.That(StoreLines(F).Last, Does.EndWith("""completed"""))
     End Sub
 
-    ' Job 5: the timer starts on an empty row, its end follows the clock, closing is refused, stopping stores it.
+    ' The timer starts on an empty row, its end follows the clock, closing is refused, stopping stores it.
     <Test>
     Public Sub Timer_RunsRefusesCloseAndStores()
         F = StartForm()
@@ -86,7 +86,7 @@ Public Class JobTests
         Assert.That(StoreLines(F).Last, Does.Contain("""00:30"""))
     End Sub
 
-    ' Job 6: deleting a selected time stores it as "delete" and takes it out of the totals of its bar, the tasks
+    ' Deleting a selected time stores it as "delete" and takes it out of the totals of its bar, the tasks
     ' above it and the per-day list.
     <Test>
     Public Sub DeleteTime_StoredAsDeleteAndTotalsDrop()
@@ -108,7 +108,7 @@ Public Class JobTests
         Assert.That(F.Lst_DurationPerDay.Rows.Count, [Is].EqualTo(4))
     End Sub
 
-    ' Job 7: the "completed tasks" filter shows the completed task's bar, which is hidden without it.
+    ' The "completed tasks" filter shows the completed task's bar, which is hidden without it.
     <Test>
     Public Sub Filter_CompletedTasks()
         F = StartForm()
@@ -118,7 +118,7 @@ Public Class JobTests
         Assert.That(F.iCompletedTasks.Down And Bar.Visible)
     End Sub
 
-    ' Job 8: expand all, collapse all, expand to the level of the level box.
+    ' Expand all, collapse all, expand to the level of the level box.
     <Test>
     Public Sub Expand_AllNoneAndToLevel()
         F = StartForm()
@@ -131,7 +131,7 @@ Public Class JobTests
         Assert.That(Parents.All(Function(n) n.Expanded = (n(F.ColIDs.Level) < 5)))
     End Sub
 
-    ' Job 9: selecting a day in the per-day list filters the tree to that day's times; the button switches it off.
+    ' Selecting a day in the per-day list filters the tree to that day's times; the button switches it off.
     <Test>
     Public Sub DurationsPerDay_FilterAndOff()
         F = StartForm()
@@ -157,7 +157,7 @@ Public Class JobTests
         Assert.That(Nodes(F).Where(Function(n) n.Visible AndAlso n(F.ColIDs.Level) = 99 AndAlso IsDate(n(F.ColIDs.tBegin_act))).Count, [Is].GreaterThan(1))
     End Sub
 
-    ' Job 10: with the master right another group and resource can be chosen and reopened; without it they are locked.
+    ' With the master right another group and resource can be chosen and reopened; without it they are locked.
     <Test>
     Public Sub OtherResource_MasterOnly()
         F = StartForm()
@@ -172,7 +172,7 @@ Public Class JobTests
         Assert.That(Registry("SaveRestart"), [Is].EqualTo("1"))
     End Sub
 
-    ' Job 11: close without saving asks when there are entries (Cancel keeps the window, Yes discards the store
+    ' Close without saving asks when there are entries (Cancel keeps the window, Yes discards the store
     ' file); window, filters, level and column widths are saved and come back at the next start.
     <Test>
     Public Sub Close_AsksAndSavesSettings()
@@ -198,7 +198,7 @@ Public Class JobTests
         Assert.That(F.treeList.Columns(F.ColIDs.Name).Width, [Is].EqualTo(333))
     End Sub
 
-    ' Job 12: the about box opens.
+    ' The about box opens.
     <Test>
     Public Sub About_Opens()
         F = StartForm()
@@ -208,7 +208,7 @@ Public Class JobTests
         Box.Close()
     End Sub
 
-    ' Job 13: help hands the help file to the help viewer.
+    ' Help hands the help file to the help viewer.
     <Test>
     Public Sub Help_GoesToTheViewer()
         Dim Log = Path.Combine(RunDir, "helpviewer.log")
@@ -220,7 +220,7 @@ Public Class JobTests
         Assert.That(File.ReadAllText(Log), Does.Contain("A-Plan12.chm"))
     End Sub
 
-    ' Job 15: the working-time switch is remembered; new times of the next start use working time.
+    ' The working-time switch is remembered; new times of the next start use working time.
     <Test>
     Public Sub Worktime_RememberedForNewTimes()
         F = StartForm()
@@ -233,7 +233,7 @@ Public Class JobTests
         CloseForm()
         Assert.That(Registry("Worktime"), [Is].EqualTo("False"))
     End Sub
-    ' Job 1 (refusals): not started by the host, a database that cannot be opened (also a MySQL start whose password
+    ' Refusals at the start: not started by the host, a database that cannot be opened (also a MySQL start whose password
     ' an earlier start has already removed), an unknown resource, no calendar: the program says why and ends (run as
     ' its own process; the message is answered with Enter).
     <TestCase("Open", "Fehler beim"), TestCase("Data_Path", "Fehler beim"), TestCase("PW", "Fehler beim"), TestCase("Res_ID_No", "Ressource nicht gefunden"), TestCase("Calendar", "Fehler!")>
@@ -261,7 +261,7 @@ Public Class JobTests
         Assert.That(Ended AndAlso Program.ExitCode = 0, "ended " & Ended & If(Ended, " exit " & Program.ExitCode & " key " & Enter.ExitCode, ""))
     End Sub
 
-    ' Job 1 (refusal without tasks): the program says that the resource has no tasks and opens an empty tree.
+    ' Start without tasks: the program says that the resource has no tasks and opens an empty tree.
     <Test>
     Public Sub Start_WithoutTasks_SaysSo()
         Dim Dir = Directory.CreateDirectory(Path.Combine(RunDir, "ohneVorgaenge")).FullName
@@ -275,7 +275,7 @@ Public Class JobTests
         Assert.That(F.treeList.Nodes.Count, [Is].EqualTo(0))
     End Sub
 
-    ' Job 14: hints on the work-/real-time cells and on the timer icons.
+    ' Hints on the work-/real-time cells and on the timer icons.
     <Test>
     Public Sub Hints_OnCellsAndIcons()
         F = StartForm()

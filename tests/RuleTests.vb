@@ -1,4 +1,4 @@
-' Regeln, auf denen die Aufgaben ruhen (design.md Abschnitte 2, 4, 6): Umrechnungen, Arbeitszeitkalender,
+' Regeln, auf denen die Aufgaben ruhen: Umrechnungen, Arbeitszeitkalender,
 ' Tagesliste, Speicherdatei, Baumregeln und Filter. Erwartete Werte aus den Regeln des Codes und sample.sql.
 Imports APlanTimeTracking
 Imports DevExpress.XtraTreeList.Nodes
